@@ -1,0 +1,62 @@
+Partial Class frmParagraph13
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents tooltip As System.Windows.Forms.ToolTip
+    Friend WithEvents tt_tooltip As System.Windows.Forms.ToolTip
+
+    Friend WithEvents tabp_weiteregrundlagen As System.Windows.Forms.TabPage
+    Friend WithEvents cbxNichtBewerteteDiagnosen As System.Windows.Forms.CheckBox
+    Friend WithEvents cbxNachforderungsverzicht As System.Windows.Forms.CheckBox
+    Friend WithEvents cbxNachforderungen As System.Windows.Forms.CheckBox
+    Friend WithEvents cbxWeitereBefunde As System.Windows.Forms.CheckBox
+    Friend WithEvents cbxWeitereUntersuchungen As System.Windows.Forms.CheckBox
+    Friend WithEvents Label44 As System.Windows.Forms.Label
+    Friend WithEvents Label41 As System.Windows.Forms.Label
+    Friend WithEvents Label34 As System.Windows.Forms.Label
+    Friend WithEvents Label33 As System.Windows.Forms.Label
+    Friend WithEvents grp_weitereuntersuchungen As System.Windows.Forms.GroupBox
+    Friend WithEvents cbxMmst As System.Windows.Forms.CheckBox
+    Friend WithEvents cbxPhq9 As System.Windows.Forms.CheckBox
+    Friend WithEvents cbxEpworth As System.Windows.Forms.CheckBox
+    Friend WithEvents cbxLeistungstest As System.Windows.Forms.CheckBox
+    Friend WithEvents Label61 As System.Windows.Forms.Label
+    Friend WithEvents Label60 As System.Windows.Forms.Label
+    Friend WithEvents Label59 As System.Windows.Forms.Label
+    Friend WithEvents Label55 As System.Windows.Forms.Label
+    Friend WithEvents tabp_untersuchungsbefunde As System.Windows.Forms.TabPage
+    Friend WithEvents txtBMI As System.Windows.Forms.TextBox
+    Friend WithEvents txtKlientenBlutdruckDiastolisch As System.Windows.Forms.TextBox
+    Friend WithEvents txtKlientenBlutdruckSystolisch As System.Windows.Forms.TextBox
+    Friend WithEvents txtKlientenPuls As System.Windows.Forms.TextBox
+    Friend WithEvents txtKlientenGroesse As System.Windows.Forms.TextBox
+    Friend WithEvents txtKlientenGewicht As System.Windows.Forms.TextBox
+    Friend WithEvents txtKlientenAlter As System.Windows.Forms.TextBox
+    Friend WithEvents comRegelmaessigkeitPuls As System.Windows.Forms.ComboBox
+    Friend WithEvents Label43 As System.Windows.Forms.Label
+    Friend WithEvents Label31 As System.Windows.Forms.Label
+    Friend WithEvents Label32 As System.Windows.Forms.Label
+    Friend WithEvents lblBMI As System.Windows.Forms.Label
+    Friend WithEvents Label29 As System.Windows.Forms.Label
+    Friend WithEvents Label30 As System.Windows.Forms.Label
+    Friend WithEvents Label27 As System.Windows.Forms.Label
+    Friend WithEvents Label28 As System.Windows.Forms.Label
+    Friend WithEvents Label40 As System.Windows.Forms.Label
+    Friend WithEvents Label39 As System.Windows.Forms.Label
+    Friend WithEvents Label38 As System.Windows.Forms.Label
+    Friend WithEvents Label37 As System.Windows.Forms.Label
+    Friend WithEvents comErnaehrungszustand As System.Windows.Forms.ComboBox
+    Friend WithEvents comAllgemeinzustand As System.Windows.Forms.ComboBox
+    Friend WithEvents Label26 As System.Windows.Forms.Label
+    Friend WithEvents Label25 As System.Windows.Forms.Label
+    Friend WithEvents Label54 As System.Windows.Forms.Label
+    Friend WithEvents tabp_allgemeineexploration As System.Windows.Forms.TabPage
+    Friend WithEvents cbxBesondereMitwirkungspflicht As System.Windows.Forms.CheckBox
+    Friend WithEvents cbxBetreuung As System.Windows.Forms.CheckBox
+    Friend WithEvents Label14 As System.Windows.Forms.Label
+    Friend WithEvents Label65 As System.Windows.Forms.Label
+    Friend WithEvents Label64 As System.Windows.Forms.Label
+    Friend WithEvents Label63 As System.Windows.Forms.Label
+    Friend WithEvents Label62 As System.Windows.Forms.Label
+    Friend WithEvents cbxBegleitpersonAnwesend As System.Windows.Forms.CheckBox
+    Friend WithEvents txtKilometerLeistungJetzt As System.Windows.Forms.TextBox
+End Class
