@@ -30,7 +30,7 @@ Public Class cAppConfig
             oSettings = oConfig.AppSettings
             ' Only unprotected sections are encrypted, so repeated calls leave an already
             ' encrypted file unchanged.
-            If Not oSettings.SectionInformation.IsProtected Then
+            If Not oSettings.SectionInformation.IsProtected AndAlso Environment.OSVersion.Platform = PlatformID.Win32NT Then
                 ' DataProtectionConfigurationProvider encrypts with Windows DPAPI, so the
                 ' protected section can only be decrypted on the Windows machine or account that
                 ' encrypted it.

@@ -380,7 +380,6 @@ Public Class cDialog
 
         If Not PiFormularfeld.FormularfeldPlatzhaltertext = "" Then
             loggen.Loggen("Platzhaltertext für Formularfeld " & PiFormularObjekt.Name & " ist vorhanden und wird auf """ & PiFormularfeld.FormularfeldPlatzhaltertext & """ gesetzt.", , "Info")
-            PiFormularObjekt.PlaceholderText = PiFormularfeld.FormularfeldPlatzhaltertext
 
         End If
 

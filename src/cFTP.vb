@@ -32,21 +32,21 @@ Public Class cFTP
             MeineAppConfig.LiesSchluesselWert("SFTPAdresse", SFTPAdresse, MeinFehler)
 
             If MeinFehler.Fehlercode <> 0 Then
-                Log.Loggen($"Fehler beim Lesen des Schlüsselwertes SFTPAdresse. Fehlercode={MeinFehler.Fehlercode}, Fehlermeldung={MeinFehler.Fehlermeldung}", IstFehler:="Info")
+                Log.Loggen($"Fehler beim Lesen des Schlüsselwertes SFTPAdresse. Fehlercode={MeinFehler.Fehlercode}, Fehlermeldung={MeinFehler.Fehlermeldung}", PiMeldungsart:="Info")
                 Exit Sub
             End If
 
             MeineAppConfig.LiesSchluesselWert("SFTPKennwort", SFTPKennwort, MeinFehler)
 
             If MeinFehler.Fehlercode <> 0 Then
-                Log.Loggen($"Fehler beim Lesen des Schlüsselwertes SFTPKennwort. Fehlercode={MeinFehler.Fehlercode}, Fehlermeldung={MeinFehler.Fehlermeldung}", IstFehler:="Info")
+                Log.Loggen($"Fehler beim Lesen des Schlüsselwertes SFTPKennwort. Fehlercode={MeinFehler.Fehlercode}, Fehlermeldung={MeinFehler.Fehlermeldung}", PiMeldungsart:="Info")
                 Exit Sub
             End If
 
             MeineAppConfig.LiesSchluesselWert("SFTPUser", SFTPUser, MeinFehler)
 
             If MeinFehler.Fehlercode <> 0 Then
-                Log.Loggen($"Fehler beim Lesen des Schlüsselwertes SFTPUser. Fehlercode={MeinFehler.Fehlercode}, Fehlermeldung={MeinFehler.Fehlermeldung}", IstFehler:="Info")
+                Log.Loggen($"Fehler beim Lesen des Schlüsselwertes SFTPUser. Fehlercode={MeinFehler.Fehlercode}, Fehlermeldung={MeinFehler.Fehlermeldung}", PiMeldungsart:="Info")
                 Exit Sub
             End If
 
@@ -104,11 +104,11 @@ Public Class cFTP
 
             client.Disconnect()
 
-            Log.Loggen("Schreiben der Datei " & PiDateiname & " war erfolgreich.", IstFehler:="Fehler")
+            Log.Loggen("Schreiben der Datei " & PiDateiname & " war erfolgreich.", PiMeldungsart:="Fehler")
 
             Return True
         Catch ex As Exception
-            Log.Loggen("Schreiben der Datei " & PiDateiname & " ist fehlgeschlagen.", IstFehler:="Fehler")
+            Log.Loggen("Schreiben der Datei " & PiDateiname & " ist fehlgeschlagen.", PiMeldungsart:="Fehler")
 
             Return False
         End Try
@@ -139,19 +139,19 @@ Public Class cFTP
             QuellDateiname = piQuellDateiPfad
             MeineAppConfig.LiesSchluesselWert("SFTPAdresse", SFTPAdresse, MeinFehler)
             If MeinFehler.Fehlercode <> 0 Then
-                MeinLog.Loggen($"Fehler beim Lesen des Schlüsselwertes SFTPAdresse. Fehlercode={MeinFehler.Fehlercode}, Fehlermeldung={MeinFehler.Fehlermeldung}", IstFehler:="Info")
+                MeinLog.Loggen($"Fehler beim Lesen des Schlüsselwertes SFTPAdresse. Fehlercode={MeinFehler.Fehlercode}, Fehlermeldung={MeinFehler.Fehlermeldung}", PiMeldungsart:="Info")
                 Return False
             End If
 
             MeineAppConfig.LiesSchluesselWert("SFTPUser", SFTPUser, MeinFehler)
             If MeinFehler.Fehlercode <> 0 Then
-                MeinLog.Loggen($"Fehler beim Lesen des Schlüsselwertes SFTPUser. Fehlercode={MeinFehler.Fehlercode}, Fehlermeldung={MeinFehler.Fehlermeldung}", IstFehler:="Info")
+                MeinLog.Loggen($"Fehler beim Lesen des Schlüsselwertes SFTPUser. Fehlercode={MeinFehler.Fehlercode}, Fehlermeldung={MeinFehler.Fehlermeldung}", PiMeldungsart:="Info")
                 Return False
             End If
 
             MeineAppConfig.LiesSchluesselWert("SFTPKennwort", SFTPKennwort, MeinFehler)
             If MeinFehler.Fehlercode <> 0 Then
-                MeinLog.Loggen($"Fehler beim Lesen des Schlüsselwertes SFTPKennwort. Fehlercode={MeinFehler.Fehlercode}, Fehlermeldung={MeinFehler.Fehlermeldung}", IstFehler:="Info")
+                MeinLog.Loggen($"Fehler beim Lesen des Schlüsselwertes SFTPKennwort. Fehlercode={MeinFehler.Fehlercode}, Fehlermeldung={MeinFehler.Fehlermeldung}", PiMeldungsart:="Info")
                 Return False
             End If
 
@@ -186,7 +186,7 @@ Public Class cFTP
             Using FileStream = File.OpenRead(QuellDateiname)
                 ' The remote path is always joined with "/", whatever separator the local path
                 ' uses.
-                MeinFTPClient.UploadFile(FileStream, $"{piVerzeichnisName}/{piDateiName}", Nothing)
+                MeinFTPClient.UploadFile(FileStream, $"{piVerzeichnisName}/{piDateiName}", CType(Nothing, Action(Of ULong)))
             End Using
 
             MeinLog.Loggen($"Logdatei wurde nach {piDateiName} übertragen.", , "Info", "F")
@@ -202,7 +202,7 @@ Public Class cFTP
             MeineAppConfig.LiesSchluesselWert("EmailAdresse", EmpfaengerEMailAdresse, MeinFehler)
 
             If MeinFehler.Fehlercode <> 0 Then
-                MeinLog.Loggen($"Fehler beim Ermitteln des Schlüsselwertes EmailAdresse. Fehlercode={MeinFehler.Fehlercode}, Fehlermeldung={MeinFehler.Fehlermeldung}", IstFehler:="Info")
+                MeinLog.Loggen($"Fehler beim Ermitteln des Schlüsselwertes EmailAdresse. Fehlercode={MeinFehler.Fehlercode}, Fehlermeldung={MeinFehler.Fehlermeldung}", PiMeldungsart:="Info")
                 Return False
             End If
 

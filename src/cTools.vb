@@ -49,6 +49,28 @@ Public Class cTools
         Application.Exit()
     End Sub
 
+    ''' <summary>
+    ''' Findet die Gutachtenart des Formulars über den Formularnamen, liest ihre Formularfelder mit ihren
+    ''' Werten und setzt jedes vorhandene Control des Formulars. PiName "" steht für alle Felder.
+    ''' </summary>
+    Public Sub FormularfelderEinlesenUndSetzenAusDB(PiForm As Form, PiName As String)
+        Using db As New Models.ZalleVanProgrammContext
+            Dim FeldIds = (From ga In db.Gutachtenenarts
+                           Join fzg In db.Formularfeldzugutachtearts On fzg.GutachtenartId Equals ga.GutachtenartId
+                           Where ga.GutachtenartFormname = PiForm.Name
+                           Select fzg.FormularfeldId).ToList
+            Dim Formularfelder = db.Formularfelds.Include(Function(ff) ff.Formularfeldwerts).
+                Where(Function(ff) FeldIds.Contains(ff.FormularfeldId) AndAlso (PiName = "" OrElse ff.FormularfeldName = PiName)).ToList
+            For Each Formularfeld In Formularfelder
+                Dim FormularObjekt = CType(MeinDialog.HoleFormularObjektDialog(Formularfeld, PiForm), Control)
+                If FormularObjekt IsNot Nothing Then
+                    MeinDialog.BefuelleAktuellerDialoginhaltInitialDB(Formularfeld)
+                    MeinDialog.BefuelleFormularObjektDialog(FormularObjekt, Formularfeld)
+                End If
+            Next
+        End Using
+    End Sub
+
     Public Sub AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(PiFormularObjektDialog As Control)
 
         MeinDialog.SetzeAktuellenDialoginhalt(PiFormularObjektDialog)
@@ -198,8 +220,8 @@ Public Class cTools
     End Function
 
     ''' <summary>
-    ''' Returns the text after the last "\". A trailing "\" gives "", and a path without "\" gives
-    ''' Nothing.
+    ''' Returns the text after the last "\" or "/". A trailing separator gives "", and a path without
+    ''' one gives Nothing.
     ''' </summary>
     Public Function ErmittleDateiname(PiPfad As String) As String
         Dim i As Integer
@@ -207,7 +229,7 @@ Public Class cTools
 
         intLen = Len(PiPfad)
         For i = intLen To 1 Step -1
-            If Mid(PiPfad, i, 1) = "\" Then
+            If Mid(PiPfad, i, 1) = "\" OrElse Mid(PiPfad, i, 1) = "/" Then
                 Return Right(PiPfad, Len(PiPfad) - i)
             End If
         Next

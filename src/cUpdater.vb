@@ -263,7 +263,7 @@ Public Class cUpdater
         ' Verbindungszeichenfolge definieren
 
         Try
-            Dim lConnectionString = $"Data Source={MeineProgrammParameter.PfadBenutzerDatenbank};Version=3;"
+            Dim lConnectionString = $"Data Source={MeineProgrammParameter.PfadBenutzerDatenbank.Replace("\", IO.Path.DirectorySeparatorChar)};Version=3;"
 
             ' Verbindung herstellen und SQL-Befehle ausführen
             Using connection As New Data.SQLite.SQLiteConnection(lConnectionString)

@@ -417,6 +417,7 @@ Public Class cVorlage
         PiFormularObjekt.Items.Clear()
 
         Dim lstGutachtenarten As List(Of Models.Gutachtenart) = LiesGutachtenarten()
+        If lstGutachtenarten Is Nothing Then Exit Sub
 
         For Each atm As Models.Gutachtenart In lstGutachtenarten
             PiFormularObjekt.Items.Add(atm.GutachtenartBezeichnung)

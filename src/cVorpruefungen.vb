@@ -353,6 +353,7 @@ Public Class cVorpruefungen
                 Else
                     poPfad = ""
                     poFehler = MeinFehler
+                    Exit Sub
                 End If
             Else 'Pfad sonst
                 poPfad = Schluesselwert
@@ -392,7 +393,7 @@ Public Class cVorpruefungen
                 Exit Sub
             End If
 
-            Dim result As MsgBoxResult = MsgBox($"Der Ort für die Ablage der benutzerspezifischen Daten wurde noch nicht gewählt. Damit das Programm starten kann, muss dieser nun gewählt werden.{vbNewLine}{vbNewLine}Möchten Sie jetzt den Ablageort für die benutzerspezifischen Daten festlegen?", vbQuestion + vbYesNo, caption:="Ablageort für benutzerspezifische Daten")
+            Dim result As MsgBoxResult = MsgBox($"Der Ort für die Ablage der benutzerspezifischen Daten wurde noch nicht gewählt. Damit das Programm starten kann, muss dieser nun gewählt werden.{vbNewLine}{vbNewLine}Möchten Sie jetzt den Ablageort für die benutzerspezifischen Daten festlegen?", vbQuestion + vbYesNo, Title:="Ablageort für benutzerspezifische Daten")
             If result = MsgBoxResult.No Then
                 poFehler.Fehlercode = -3
                 poFehler.Fehlermeldung = "Der Benutzer hat die Wahl des Ablageortes für die benutzerspezifischen Daten abgebrochen."

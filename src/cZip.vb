@@ -20,7 +20,13 @@ Public Class cZip
 
             ' ZIP-Archiv in den Zielordner entpacken.
             myTools.Warte(3000)
-            ZipFile.ExtractToDirectory(piArchivPfad, piZielPfad, True)
+            Using archiv As ZipArchive = ZipFile.OpenRead(piArchivPfad)
+                For Each eintrag As ZipArchiveEntry In archiv.Entries
+                    Dim zielDatei As String = Path.Combine(piZielPfad, eintrag.FullName)
+                    Directory.CreateDirectory(Path.GetDirectoryName(zielDatei))
+                    If eintrag.Name <> "" Then eintrag.ExtractToFile(zielDatei, True)
+                Next
+            End Using
 
             poFehler.Fehlercode = 0
             poFehler.Fehlermeldung = $"Die ZIP-Datei '{piArchivPfad}' wurde erfolgreich nach '{piZielPfad}' entpackt."
@@ -64,7 +70,7 @@ Public Class cZip
         End If
 
         Dim zielBasis As String = Path.GetFullPath(zielOrdner)
-        If Not Path.EndsInDirectorySeparator(zielBasis) Then
+        If Not zielBasis.EndsWith(Path.DirectorySeparatorChar) Then
             zielBasis &= Path.DirectorySeparatorChar
         End If
 

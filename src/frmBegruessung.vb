@@ -16,6 +16,7 @@ Public Class frmBegruessung
     Private Sub ErstelleButtons(PiGutachtenArten As List(Of Gutachtenart))
 
         Dim i = 0
+        If PiGutachtenArten Is Nothing Then Exit Sub
         For Each GAL As Gutachtenart In PiGutachtenArten
 
             'die Buttons erzeugen

@@ -30,97 +30,97 @@ Partial Public Class frmParagraph11
         End If
         ' This runs after the child boxes are cleared, so the update sees the group in its final
         ' hidden or shown state.
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub comAnrede_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comAnrede.SelectedIndexChanged
         ' This is a late-bound access on sender. It needs Option Strict Off and a sender that
         ' exposes SelectedItem, which is the ComboBox here.
-        lblGeschlecht.Text = MannOderFrau(sender.selecteditem)
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        lblGeschlecht.Text = Tools.MannOderFrau(sender.selecteditem)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
         ' comInhaberBewerber is passed again with the new salutation in place. Its entry is
         ' therefore rebuilt even though its own selection did not change.
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(comInhaberBewerber)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(comInhaberBewerber)
     End Sub
 
     Private Sub comInhaberBewerber_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comInhaberBewerber.SelectedIndexChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub comAllgemeinzustand_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comAllgemeinzustand.SelectedIndexChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub comErnaehrungszustand_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comErnaehrungszustand.SelectedIndexChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub comRegelmaessigkeitPuls_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comRegelmaessigkeitPuls.SelectedIndexChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub comKooperation_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comKooperation.SelectedIndexChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxLeistungstest_CheckedChanged(sender As Object, e As EventArgs) Handles cbxLeistungstest.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxEpworth_CheckedChanged(sender As Object, e As EventArgs) Handles cbxEpworth.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxPhq9_CheckedChanged(sender As Object, e As EventArgs) Handles cbxPhq9.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxMmst_CheckedChanged(sender As Object, e As EventArgs) Handles cbxMmst.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxLabor_CheckedChanged(sender As Object, e As EventArgs) Handles cbxLabor.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxWeitereBefunde_CheckedChanged(sender As Object, e As EventArgs) Handles cbxWeitereBefunde.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxNachforderungen_CheckedChanged(sender As Object, e As EventArgs) Handles cbxNachforderungen.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxNachforderungsverzicht_CheckedChanged(sender As Object, e As EventArgs) Handles cbxNachforderungsverzicht.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxNegativerLeistungstest_CheckedChanged(sender As Object, e As EventArgs) Handles cbxNegativerLeistungstest.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxBehandlergutachten_CheckedChanged(sender As Object, e As EventArgs) Handles cbxBehandlergutachten.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxAlltaeglicheAktivitaeten_CheckedChanged(sender As Object, e As EventArgs) Handles cbxAlltaeglicheAktivitaeten.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxKumulation_CheckedChanged(sender As Object, e As EventArgs) Handles cbxKumulation.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxKompensation_CheckedChanged(sender As Object, e As EventArgs) Handles cbxKompensation.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxNichtBewerteteDiagnosen_CheckedChanged(sender As Object, e As EventArgs) Handles cbxNichtBewerteteDiagnosen.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxNachbegutachtung_CheckedChanged(sender As Object, e As EventArgs) Handles cbxNachbegutachtung.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     ''' <summary>
@@ -128,83 +128,83 @@ Partial Public Class frmParagraph11
     ''' the entry once when focus moves away.
     ''' </summary>
     Private Sub txtKlientenNummer_Leave(sender As Object, e As EventArgs) Handles txtKlientenNummer.Leave
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub txtDatumAerztlicheBegutachtung_Leave(sender As Object, e As EventArgs) Handles txtDatumAerztlicheBegutachtung.Leave
         ' The same normalise-then-update order as for the birth date applies here. Keep the two
         ' handlers in step when changing either.
-        sender.Text = AlsDatum(sender.Text)
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        sender.Text = Tools.AlsDatum(sender.Text)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
         If txtGeburtsdatum.Text <> "" Then
-            txtKlientenAlter.Text = BerechneAlter(txtGeburtsdatum.Text, txtDatumAerztlicheBegutachtung.Text)
+            txtKlientenAlter.Text = Tools.BerechneAlter(txtGeburtsdatum.Text, txtDatumAerztlicheBegutachtung.Text)
         End If
     End Sub
 
     Private Sub txtGeburtsdatum_Leave(sender As Object, e As EventArgs) Handles txtGeburtsdatum.Leave
         ' The date is normalised before it is passed on, so the update and the age calculation
         ' both receive the AlsDatum form and not the raw input.
-        sender.Text = AlsDatum(sender.Text)
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        sender.Text = Tools.AlsDatum(sender.Text)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
         ' The age is recalculated only when both dates are filled in. Otherwise txtKlientenAlter
         ' keeps whatever value it already had.
         If txtDatumAerztlicheBegutachtung.Text <> "" Then
-            txtKlientenAlter.Text = BerechneAlter(txtGeburtsdatum.Text, txtDatumAerztlicheBegutachtung.Text)
+            txtKlientenAlter.Text = Tools.BerechneAlter(txtGeburtsdatum.Text, txtDatumAerztlicheBegutachtung.Text)
         End If
     End Sub
 
     Private Sub txtNachname_Leave(sender As Object, e As EventArgs) Handles txtNachname.Leave
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub txtOrt_Leave(sender As Object, e As EventArgs) Handles txtOrt.Leave
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub txtPLZ_Leave(sender As Object, e As EventArgs) Handles txtPLZ.Leave
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub txtStrasse_Leave(sender As Object, e As EventArgs) Handles txtStrasse.Leave
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub txtVorname_Leave(sender As Object, e As EventArgs) Handles txtVorname.Leave
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub txtFahrerlaubnisSeit_Leave(sender As Object, e As EventArgs) Handles txtFahrerlaubnisSeit.Leave
         ' An empty value is never passed on, so clearing this field leaves the previously stored
         ' entry unchanged.
-        If txtFahrerlaubnisSeit.Text <> "" Then AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        If txtFahrerlaubnisSeit.Text <> "" Then Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub txtKilometerLeistungFrueher_Leave(sender As Object, e As EventArgs) Handles txtKilometerLeistungFrueher.Leave
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub txtKilometerLeistungJetzt_Leave(sender As Object, e As EventArgs) Handles txtKilometerLeistungJetzt.Leave
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxNachtraeglicherBefundeingang_CheckedChanged(sender As Object, e As EventArgs) Handles cbxNachtraeglicherBefundeingang.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxBegleitpersonAnwesend_CheckedChanged(sender As Object, e As EventArgs) Handles cbxBegleitpersonAnwesend.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxBetreuung_CheckedChanged(sender As Object, e As EventArgs) Handles cbxBetreuung.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxBesondereMitwirkungspflicht_CheckedChanged(sender As Object, e As EventArgs) Handles cbxBesondereMitwirkungspflicht.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxVerzichtAufGruppeZwei_CheckedChanged(sender As Object, e As EventArgs) Handles cbxVerzichtAufGruppeZwei.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
 End Class

@@ -558,7 +558,6 @@ Partial Class frmParagraph11
         Me.txtBMI.Enabled = False
         Me.txtBMI.Location = New Point(139, 201)
         Me.txtBMI.Name = "txtBMI"
-        Me.txtBMI.PlaceholderText = "BMI"
         Me.txtBMI.Size = New Size(39, 23)
         Me.txtBMI.TabIndex = 6
         '
@@ -566,7 +565,6 @@ Partial Class frmParagraph11
         '
         Me.txtKlientenBlutdruckDiastolisch.Location = New Point(139, 259)
         Me.txtKlientenBlutdruckDiastolisch.Name = "txtKlientenBlutdruckDiastolisch"
-        Me.txtKlientenBlutdruckDiastolisch.PlaceholderText = "Blutdruck"
         Me.txtKlientenBlutdruckDiastolisch.Size = New Size(39, 23)
         Me.txtKlientenBlutdruckDiastolisch.TabIndex = 8
         '
@@ -574,7 +572,6 @@ Partial Class frmParagraph11
         '
         Me.txtKlientenBlutdruckSystolisch.Location = New Point(139, 230)
         Me.txtKlientenBlutdruckSystolisch.Name = "txtKlientenBlutdruckSystolisch"
-        Me.txtKlientenBlutdruckSystolisch.PlaceholderText = "Blutdruck"
         Me.txtKlientenBlutdruckSystolisch.Size = New Size(39, 23)
         Me.txtKlientenBlutdruckSystolisch.TabIndex = 7
         '
@@ -582,7 +579,6 @@ Partial Class frmParagraph11
         '
         Me.txtKlientenPuls.Location = New Point(139, 288)
         Me.txtKlientenPuls.Name = "txtKlientenPuls"
-        Me.txtKlientenPuls.PlaceholderText = "Puls"
         Me.txtKlientenPuls.Size = New Size(39, 23)
         Me.txtKlientenPuls.TabIndex = 9
         '
@@ -590,7 +586,6 @@ Partial Class frmParagraph11
         '
         Me.txtKlientenGroesse.Location = New Point(140, 177)
         Me.txtKlientenGroesse.Name = "txtKlientenGroesse"
-        Me.txtKlientenGroesse.PlaceholderText = "Klientenkörpergröße"
         Me.txtKlientenGroesse.Size = New Size(39, 23)
         Me.txtKlientenGroesse.TabIndex = 5
         '
@@ -598,7 +593,6 @@ Partial Class frmParagraph11
         '
         Me.txtKlientenGewicht.Location = New Point(140, 148)
         Me.txtKlientenGewicht.Name = "txtKlientenGewicht"
-        Me.txtKlientenGewicht.PlaceholderText = "Klientengewicht"
         Me.txtKlientenGewicht.Size = New Size(39, 23)
         Me.txtKlientenGewicht.TabIndex = 4
         '
@@ -606,7 +600,6 @@ Partial Class frmParagraph11
         '
         Me.txtKlientenAlter.Location = New Point(140, 36)
         Me.txtKlientenAlter.Name = "txtKlientenAlter"
-        Me.txtKlientenAlter.PlaceholderText = "Klientenalter"
         Me.txtKlientenAlter.Size = New Size(39, 23)
         Me.txtKlientenAlter.TabIndex = 1
         '
@@ -892,7 +885,6 @@ Partial Class frmParagraph11
         Me.txt_leber_text.Enabled = False
         Me.txt_leber_text.Location = New Point(1336, 44)
         Me.txt_leber_text.Name = "txt_leber_text"
-        Me.txt_leber_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_leber_text.Size = New Size(221, 23)
         Me.txt_leber_text.TabIndex = 118
         '
@@ -901,7 +893,6 @@ Partial Class frmParagraph11
         Me.txt_vegetativum_text.Enabled = False
         Me.txt_vegetativum_text.Location = New Point(1336, 139)
         Me.txt_vegetativum_text.Name = "txt_vegetativum_text"
-        Me.txt_vegetativum_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_vegetativum_text.Size = New Size(221, 23)
         Me.txt_vegetativum_text.TabIndex = 115
         '
@@ -910,7 +901,6 @@ Partial Class frmParagraph11
         Me.txt_muskelreflexe_text.Enabled = False
         Me.txt_muskelreflexe_text.Location = New Point(1336, 107)
         Me.txt_muskelreflexe_text.Name = "txt_muskelreflexe_text"
-        Me.txt_muskelreflexe_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_muskelreflexe_text.Size = New Size(221, 23)
         Me.txt_muskelreflexe_text.TabIndex = 93
         '
@@ -919,7 +909,6 @@ Partial Class frmParagraph11
         Me.txt_extremitaeten_text.Enabled = False
         Me.txt_extremitaeten_text.Location = New Point(1336, 78)
         Me.txt_extremitaeten_text.Name = "txt_extremitaeten_text"
-        Me.txt_extremitaeten_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_extremitaeten_text.Size = New Size(221, 23)
         Me.txt_extremitaeten_text.TabIndex = 91
         '
@@ -928,7 +917,6 @@ Partial Class frmParagraph11
         Me.txt_herzlunge_text.Enabled = False
         Me.txt_herzlunge_text.Location = New Point(1336, 15)
         Me.txt_herzlunge_text.Name = "txt_herzlunge_text"
-        Me.txt_herzlunge_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_herzlunge_text.Size = New Size(221, 23)
         Me.txt_herzlunge_text.TabIndex = 77
         '
@@ -936,7 +924,6 @@ Partial Class frmParagraph11
         '
         Me.txtKilometerLeistungJetzt.Location = New Point(131, 273)
         Me.txtKilometerLeistungJetzt.Name = "txtKilometerLeistungJetzt"
-        Me.txtKilometerLeistungJetzt.PlaceholderText = "jetzige km-Leistung"
         Me.txtKilometerLeistungJetzt.Size = New Size(65, 23)
         Me.txtKilometerLeistungJetzt.TabIndex = 7
         '
@@ -944,7 +931,6 @@ Partial Class frmParagraph11
         '
         Me.txtKilometerLeistungFrueher.Location = New Point(131, 246)
         Me.txtKilometerLeistungFrueher.Name = "txtKilometerLeistungFrueher"
-        Me.txtKilometerLeistungFrueher.PlaceholderText = "frühere km-Leistung"
         Me.txtKilometerLeistungFrueher.Size = New Size(65, 23)
         Me.txtKilometerLeistungFrueher.TabIndex = 6
         '
@@ -952,7 +938,6 @@ Partial Class frmParagraph11
         '
         Me.txtFahrerlaubnisSeit.Location = New Point(131, 208)
         Me.txtFahrerlaubnisSeit.Name = "txtFahrerlaubnisSeit"
-        Me.txtFahrerlaubnisSeit.PlaceholderText = "Fahrerlaubnis seit"
         Me.txtFahrerlaubnisSeit.Size = New Size(100, 23)
         Me.txtFahrerlaubnisSeit.TabIndex = 5
         '
@@ -1318,7 +1303,6 @@ Partial Class frmParagraph11
         '
         Me.txtStrasse.Location = New Point(133, 195)
         Me.txtStrasse.Name = "txtStrasse"
-        Me.txtStrasse.PlaceholderText = "Strasse"
         Me.txtStrasse.Size = New Size(206, 23)
         Me.txtStrasse.TabIndex = 6
         '
@@ -1326,7 +1310,6 @@ Partial Class frmParagraph11
         '
         Me.txtKlientenNummer.Location = New Point(133, 51)
         Me.txtKlientenNummer.Name = "txtKlientenNummer"
-        Me.txtKlientenNummer.PlaceholderText = "Klientennummer"
         Me.txtKlientenNummer.Size = New Size(100, 23)
         Me.txtKlientenNummer.TabIndex = 1
         '
@@ -1334,7 +1317,6 @@ Partial Class frmParagraph11
         '
         Me.txtFahrerlaubnisKlassenSonstige.Location = New Point(483, 450)
         Me.txtFahrerlaubnisKlassenSonstige.Name = "txtFahrerlaubnisKlassenSonstige"
-        Me.txtFahrerlaubnisKlassenSonstige.PlaceholderText = "sonstige Fahrerlaubnisklassen"
         Me.txtFahrerlaubnisKlassenSonstige.Size = New Size(300, 23)
         Me.txtFahrerlaubnisKlassenSonstige.TabIndex = 11
         Me.txtFahrerlaubnisKlassenSonstige.Visible = False
@@ -1343,7 +1325,6 @@ Partial Class frmParagraph11
         '
         Me.txtGeburtsdatum.Location = New Point(133, 166)
         Me.txtGeburtsdatum.Name = "txtGeburtsdatum"
-        Me.txtGeburtsdatum.PlaceholderText = "Geburtsdatum"
         Me.txtGeburtsdatum.Size = New Size(100, 23)
         Me.txtGeburtsdatum.TabIndex = 5
         '
@@ -1351,7 +1332,6 @@ Partial Class frmParagraph11
         '
         Me.txtOrt.Location = New Point(193, 224)
         Me.txtOrt.Name = "txtOrt"
-        Me.txtOrt.PlaceholderText = "Ort"
         Me.txtOrt.Size = New Size(146, 23)
         Me.txtOrt.TabIndex = 8
         '
@@ -1359,7 +1339,6 @@ Partial Class frmParagraph11
         '
         Me.txtPLZ.Location = New Point(133, 224)
         Me.txtPLZ.Name = "txtPLZ"
-        Me.txtPLZ.PlaceholderText = "PLZ"
         Me.txtPLZ.Size = New Size(54, 23)
         Me.txtPLZ.TabIndex = 7
         '
@@ -1367,7 +1346,6 @@ Partial Class frmParagraph11
         '
         Me.txtNachname.Location = New Point(133, 108)
         Me.txtNachname.Name = "txtNachname"
-        Me.txtNachname.PlaceholderText = "Nachname"
         Me.txtNachname.Size = New Size(100, 23)
         Me.txtNachname.TabIndex = 3
         '
@@ -1375,7 +1353,6 @@ Partial Class frmParagraph11
         '
         Me.txtVorname.Location = New Point(133, 137)
         Me.txtVorname.Name = "txtVorname"
-        Me.txtVorname.PlaceholderText = "Vorname"
         Me.txtVorname.Size = New Size(100, 23)
         Me.txtVorname.TabIndex = 4
         '
@@ -1608,7 +1585,6 @@ Partial Class frmParagraph11
         '
         Me.txtDatumAerztlicheBegutachtung.Location = New Point(196, 161)
         Me.txtDatumAerztlicheBegutachtung.Name = "txtDatumAerztlicheBegutachtung"
-        Me.txtDatumAerztlicheBegutachtung.PlaceholderText = "Datum ärztliche Begutachtung"
         Me.txtDatumAerztlicheBegutachtung.Size = New Size(100, 23)
         Me.txtDatumAerztlicheBegutachtung.TabIndex = 5
         '

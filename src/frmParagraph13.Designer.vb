@@ -476,7 +476,6 @@ Partial Class frmParagraph13
         Me.txtBMI.Enabled = False
         Me.txtBMI.Location = New System.Drawing.Point(139, 201)
         Me.txtBMI.Name = "txtBMI"
-        Me.txtBMI.PlaceholderText = "BMI"
         Me.txtBMI.Size = New System.Drawing.Size(39, 23)
         Me.txtBMI.TabIndex = 6
         '
@@ -484,7 +483,6 @@ Partial Class frmParagraph13
         '
         Me.txtKlientenBlutdruckDiastolisch.Location = New System.Drawing.Point(139, 259)
         Me.txtKlientenBlutdruckDiastolisch.Name = "txtKlientenBlutdruckDiastolisch"
-        Me.txtKlientenBlutdruckDiastolisch.PlaceholderText = "Blutdruck"
         Me.txtKlientenBlutdruckDiastolisch.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenBlutdruckDiastolisch.TabIndex = 8
         '
@@ -492,7 +490,6 @@ Partial Class frmParagraph13
         '
         Me.txtKlientenBlutdruckSystolisch.Location = New System.Drawing.Point(139, 230)
         Me.txtKlientenBlutdruckSystolisch.Name = "txtKlientenBlutdruckSystolisch"
-        Me.txtKlientenBlutdruckSystolisch.PlaceholderText = "Blutdruck"
         Me.txtKlientenBlutdruckSystolisch.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenBlutdruckSystolisch.TabIndex = 7
         '
@@ -500,7 +497,6 @@ Partial Class frmParagraph13
         '
         Me.txtKlientenPuls.Location = New System.Drawing.Point(139, 288)
         Me.txtKlientenPuls.Name = "txtKlientenPuls"
-        Me.txtKlientenPuls.PlaceholderText = "Puls"
         Me.txtKlientenPuls.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenPuls.TabIndex = 9
         '
@@ -508,7 +504,6 @@ Partial Class frmParagraph13
         '
         Me.txtKlientenGroesse.Location = New System.Drawing.Point(140, 177)
         Me.txtKlientenGroesse.Name = "txtKlientenGroesse"
-        Me.txtKlientenGroesse.PlaceholderText = "Klientenkörpergröße"
         Me.txtKlientenGroesse.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenGroesse.TabIndex = 5
         '
@@ -516,7 +511,6 @@ Partial Class frmParagraph13
         '
         Me.txtKlientenGewicht.Location = New System.Drawing.Point(140, 148)
         Me.txtKlientenGewicht.Name = "txtKlientenGewicht"
-        Me.txtKlientenGewicht.PlaceholderText = "Klientengewicht"
         Me.txtKlientenGewicht.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenGewicht.TabIndex = 4
         '
@@ -524,7 +518,6 @@ Partial Class frmParagraph13
         '
         Me.txtKlientenAlter.Location = New System.Drawing.Point(140, 36)
         Me.txtKlientenAlter.Name = "txtKlientenAlter"
-        Me.txtKlientenAlter.PlaceholderText = "Klientenalter"
         Me.txtKlientenAlter.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenAlter.TabIndex = 1
         '
@@ -804,7 +797,6 @@ Partial Class frmParagraph13
         '
         Me.txtKilometerLeistungJetzt.Location = New System.Drawing.Point(131, 273)
         Me.txtKilometerLeistungJetzt.Name = "txtKilometerLeistungJetzt"
-        Me.txtKilometerLeistungJetzt.PlaceholderText = "jetzige km-Leistung"
         Me.txtKilometerLeistungJetzt.Size = New System.Drawing.Size(65, 23)
         Me.txtKilometerLeistungJetzt.TabIndex = 7
         '
@@ -812,7 +804,6 @@ Partial Class frmParagraph13
         '
         Me.txtKilometerLeistungFrueher.Location = New System.Drawing.Point(131, 246)
         Me.txtKilometerLeistungFrueher.Name = "txtKilometerLeistungFrueher"
-        Me.txtKilometerLeistungFrueher.PlaceholderText = "frühere km-Leistung"
         Me.txtKilometerLeistungFrueher.Size = New System.Drawing.Size(65, 23)
         Me.txtKilometerLeistungFrueher.TabIndex = 6
         '
@@ -820,7 +811,6 @@ Partial Class frmParagraph13
         '
         Me.txtFahrerlaubnisSeit.Location = New System.Drawing.Point(131, 208)
         Me.txtFahrerlaubnisSeit.Name = "txtFahrerlaubnisSeit"
-        Me.txtFahrerlaubnisSeit.PlaceholderText = "Fahrerlaubnis seit"
         Me.txtFahrerlaubnisSeit.Size = New System.Drawing.Size(100, 23)
         Me.txtFahrerlaubnisSeit.TabIndex = 5
         '
@@ -1093,7 +1083,6 @@ Partial Class frmParagraph13
         '
         Me.txtStrasse.Location = New System.Drawing.Point(133, 195)
         Me.txtStrasse.Name = "txtStrasse"
-        Me.txtStrasse.PlaceholderText = "Strasse"
         Me.txtStrasse.Size = New System.Drawing.Size(206, 23)
         Me.txtStrasse.TabIndex = 6
         '
@@ -1101,7 +1090,6 @@ Partial Class frmParagraph13
         '
         Me.txtKlientenNummer.Location = New System.Drawing.Point(133, 51)
         Me.txtKlientenNummer.Name = "txtKlientenNummer"
-        Me.txtKlientenNummer.PlaceholderText = "Klientennummer"
         Me.txtKlientenNummer.Size = New System.Drawing.Size(100, 23)
         Me.txtKlientenNummer.TabIndex = 1
         '
@@ -1109,7 +1097,6 @@ Partial Class frmParagraph13
         '
         Me.txtFahrerlaubnisKlassenSonstige.Location = New System.Drawing.Point(483, 450)
         Me.txtFahrerlaubnisKlassenSonstige.Name = "txtFahrerlaubnisKlassenSonstige"
-        Me.txtFahrerlaubnisKlassenSonstige.PlaceholderText = "sonstige Fahrerlaubnisklassen"
         Me.txtFahrerlaubnisKlassenSonstige.Size = New System.Drawing.Size(300, 23)
         Me.txtFahrerlaubnisKlassenSonstige.TabIndex = 11
         Me.txtFahrerlaubnisKlassenSonstige.Visible = False
@@ -1118,7 +1105,6 @@ Partial Class frmParagraph13
         '
         Me.txtGeburtsdatum.Location = New System.Drawing.Point(133, 166)
         Me.txtGeburtsdatum.Name = "txtGeburtsdatum"
-        Me.txtGeburtsdatum.PlaceholderText = "Geburtsdatum"
         Me.txtGeburtsdatum.Size = New System.Drawing.Size(100, 23)
         Me.txtGeburtsdatum.TabIndex = 5
         '
@@ -1126,7 +1112,6 @@ Partial Class frmParagraph13
         '
         Me.txtOrt.Location = New System.Drawing.Point(193, 224)
         Me.txtOrt.Name = "txtOrt"
-        Me.txtOrt.PlaceholderText = "Ort"
         Me.txtOrt.Size = New System.Drawing.Size(146, 23)
         Me.txtOrt.TabIndex = 8
         '
@@ -1134,7 +1119,6 @@ Partial Class frmParagraph13
         '
         Me.txtPLZ.Location = New System.Drawing.Point(133, 224)
         Me.txtPLZ.Name = "txtPLZ"
-        Me.txtPLZ.PlaceholderText = "PLZ"
         Me.txtPLZ.Size = New System.Drawing.Size(54, 23)
         Me.txtPLZ.TabIndex = 7
         '
@@ -1142,7 +1126,6 @@ Partial Class frmParagraph13
         '
         Me.txtNachname.Location = New System.Drawing.Point(133, 108)
         Me.txtNachname.Name = "txtNachname"
-        Me.txtNachname.PlaceholderText = "Nachname"
         Me.txtNachname.Size = New System.Drawing.Size(100, 23)
         Me.txtNachname.TabIndex = 3
         '
@@ -1150,7 +1133,6 @@ Partial Class frmParagraph13
         '
         Me.txtVorname.Location = New System.Drawing.Point(133, 137)
         Me.txtVorname.Name = "txtVorname"
-        Me.txtVorname.PlaceholderText = "Vorname"
         Me.txtVorname.Size = New System.Drawing.Size(100, 23)
         Me.txtVorname.TabIndex = 4
         '
@@ -1383,7 +1365,6 @@ Partial Class frmParagraph13
         '
         Me.txtDatumAerztlicheBegutachtung.Location = New System.Drawing.Point(196, 161)
         Me.txtDatumAerztlicheBegutachtung.Name = "txtDatumAerztlicheBegutachtung"
-        Me.txtDatumAerztlicheBegutachtung.PlaceholderText = "Datum ärztliche Begutachtung"
         Me.txtDatumAerztlicheBegutachtung.Size = New System.Drawing.Size(100, 23)
         Me.txtDatumAerztlicheBegutachtung.TabIndex = 5
         '

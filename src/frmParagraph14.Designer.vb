@@ -387,7 +387,6 @@ Partial Class frmParagraph14
         Me.txtBMI.Enabled = False
         Me.txtBMI.Location = New System.Drawing.Point(139, 201)
         Me.txtBMI.Name = "txtBMI"
-        Me.txtBMI.PlaceholderText = "BMI"
         Me.txtBMI.Size = New System.Drawing.Size(39, 23)
         Me.txtBMI.TabIndex = 6
         '
@@ -395,7 +394,6 @@ Partial Class frmParagraph14
         '
         Me.txtKlientenBlutdruckDiastolisch.Location = New System.Drawing.Point(139, 259)
         Me.txtKlientenBlutdruckDiastolisch.Name = "txtKlientenBlutdruckDiastolisch"
-        Me.txtKlientenBlutdruckDiastolisch.PlaceholderText = "Blutdruck"
         Me.txtKlientenBlutdruckDiastolisch.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenBlutdruckDiastolisch.TabIndex = 8
         '
@@ -403,7 +401,6 @@ Partial Class frmParagraph14
         '
         Me.txtKlientenBlutdruckSystolisch.Location = New System.Drawing.Point(139, 230)
         Me.txtKlientenBlutdruckSystolisch.Name = "txtKlientenBlutdruckSystolisch"
-        Me.txtKlientenBlutdruckSystolisch.PlaceholderText = "Blutdruck"
         Me.txtKlientenBlutdruckSystolisch.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenBlutdruckSystolisch.TabIndex = 7
         '
@@ -411,7 +408,6 @@ Partial Class frmParagraph14
         '
         Me.txtKlientenPuls.Location = New System.Drawing.Point(139, 288)
         Me.txtKlientenPuls.Name = "txtKlientenPuls"
-        Me.txtKlientenPuls.PlaceholderText = "Puls"
         Me.txtKlientenPuls.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenPuls.TabIndex = 9
         '
@@ -419,7 +415,6 @@ Partial Class frmParagraph14
         '
         Me.txtKlientenGroesse.Location = New System.Drawing.Point(140, 177)
         Me.txtKlientenGroesse.Name = "txtKlientenGroesse"
-        Me.txtKlientenGroesse.PlaceholderText = "Klientenkörpergröße"
         Me.txtKlientenGroesse.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenGroesse.TabIndex = 5
         '
@@ -427,7 +422,6 @@ Partial Class frmParagraph14
         '
         Me.txtKlientenGewicht.Location = New System.Drawing.Point(140, 148)
         Me.txtKlientenGewicht.Name = "txtKlientenGewicht"
-        Me.txtKlientenGewicht.PlaceholderText = "Klientengewicht"
         Me.txtKlientenGewicht.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenGewicht.TabIndex = 4
         '
@@ -435,7 +429,6 @@ Partial Class frmParagraph14
         '
         Me.txtKlientenAlter.Location = New System.Drawing.Point(140, 36)
         Me.txtKlientenAlter.Name = "txtKlientenAlter"
-        Me.txtKlientenAlter.PlaceholderText = "Klientenalter"
         Me.txtKlientenAlter.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenAlter.TabIndex = 1
         '
@@ -660,7 +653,6 @@ Partial Class frmParagraph14
         Me.txt_leber_text.Enabled = False
         Me.txt_leber_text.Location = New System.Drawing.Point(1336, 44)
         Me.txt_leber_text.Name = "txt_leber_text"
-        Me.txt_leber_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_leber_text.Size = New System.Drawing.Size(221, 23)
         Me.txt_leber_text.TabIndex = 118
         '
@@ -669,7 +661,6 @@ Partial Class frmParagraph14
         Me.txt_vegetativum_text.Enabled = False
         Me.txt_vegetativum_text.Location = New System.Drawing.Point(1336, 139)
         Me.txt_vegetativum_text.Name = "txt_vegetativum_text"
-        Me.txt_vegetativum_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_vegetativum_text.Size = New System.Drawing.Size(221, 23)
         Me.txt_vegetativum_text.TabIndex = 115
         '
@@ -678,7 +669,6 @@ Partial Class frmParagraph14
         Me.txt_muskelreflexe_text.Enabled = False
         Me.txt_muskelreflexe_text.Location = New System.Drawing.Point(1336, 107)
         Me.txt_muskelreflexe_text.Name = "txt_muskelreflexe_text"
-        Me.txt_muskelreflexe_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_muskelreflexe_text.Size = New System.Drawing.Size(221, 23)
         Me.txt_muskelreflexe_text.TabIndex = 93
         '
@@ -687,7 +677,6 @@ Partial Class frmParagraph14
         Me.txt_extremitaeten_text.Enabled = False
         Me.txt_extremitaeten_text.Location = New System.Drawing.Point(1336, 78)
         Me.txt_extremitaeten_text.Name = "txt_extremitaeten_text"
-        Me.txt_extremitaeten_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_extremitaeten_text.Size = New System.Drawing.Size(221, 23)
         Me.txt_extremitaeten_text.TabIndex = 91
         '
@@ -696,7 +685,6 @@ Partial Class frmParagraph14
         Me.txt_herzlunge_text.Enabled = False
         Me.txt_herzlunge_text.Location = New System.Drawing.Point(1336, 15)
         Me.txt_herzlunge_text.Name = "txt_herzlunge_text"
-        Me.txt_herzlunge_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_herzlunge_text.Size = New System.Drawing.Size(221, 23)
         Me.txt_herzlunge_text.TabIndex = 77
         '
@@ -971,7 +959,6 @@ Partial Class frmParagraph14
         '
         Me.txtStrasse.Location = New System.Drawing.Point(133, 195)
         Me.txtStrasse.Name = "txtStrasse"
-        Me.txtStrasse.PlaceholderText = "Strasse"
         Me.txtStrasse.Size = New System.Drawing.Size(206, 23)
         Me.txtStrasse.TabIndex = 6
         '
@@ -979,7 +966,6 @@ Partial Class frmParagraph14
         '
         Me.txtKlientenNummer.Location = New System.Drawing.Point(133, 51)
         Me.txtKlientenNummer.Name = "txtKlientenNummer"
-        Me.txtKlientenNummer.PlaceholderText = "Klientennummer"
         Me.txtKlientenNummer.Size = New System.Drawing.Size(100, 23)
         Me.txtKlientenNummer.TabIndex = 1
         '
@@ -987,7 +973,6 @@ Partial Class frmParagraph14
         '
         Me.txtFahrerlaubnisKlassenSonstige.Location = New System.Drawing.Point(483, 450)
         Me.txtFahrerlaubnisKlassenSonstige.Name = "txtFahrerlaubnisKlassenSonstige"
-        Me.txtFahrerlaubnisKlassenSonstige.PlaceholderText = "sonstige Fahrerlaubnisklassen"
         Me.txtFahrerlaubnisKlassenSonstige.Size = New System.Drawing.Size(300, 23)
         Me.txtFahrerlaubnisKlassenSonstige.TabIndex = 11
         Me.txtFahrerlaubnisKlassenSonstige.Visible = False
@@ -996,7 +981,6 @@ Partial Class frmParagraph14
         '
         Me.txtGeburtsdatum.Location = New System.Drawing.Point(133, 166)
         Me.txtGeburtsdatum.Name = "txtGeburtsdatum"
-        Me.txtGeburtsdatum.PlaceholderText = "Geburtsdatum"
         Me.txtGeburtsdatum.Size = New System.Drawing.Size(100, 23)
         Me.txtGeburtsdatum.TabIndex = 5
         '
@@ -1004,7 +988,6 @@ Partial Class frmParagraph14
         '
         Me.txtOrt.Location = New System.Drawing.Point(193, 224)
         Me.txtOrt.Name = "txtOrt"
-        Me.txtOrt.PlaceholderText = "Ort"
         Me.txtOrt.Size = New System.Drawing.Size(146, 23)
         Me.txtOrt.TabIndex = 8
         '
@@ -1012,7 +995,6 @@ Partial Class frmParagraph14
         '
         Me.txtPLZ.Location = New System.Drawing.Point(133, 224)
         Me.txtPLZ.Name = "txtPLZ"
-        Me.txtPLZ.PlaceholderText = "PLZ"
         Me.txtPLZ.Size = New System.Drawing.Size(54, 23)
         Me.txtPLZ.TabIndex = 7
         '
@@ -1020,7 +1002,6 @@ Partial Class frmParagraph14
         '
         Me.txtNachname.Location = New System.Drawing.Point(133, 108)
         Me.txtNachname.Name = "txtNachname"
-        Me.txtNachname.PlaceholderText = "Nachname"
         Me.txtNachname.Size = New System.Drawing.Size(100, 23)
         Me.txtNachname.TabIndex = 3
         '
@@ -1028,7 +1009,6 @@ Partial Class frmParagraph14
         '
         Me.txtVorname.Location = New System.Drawing.Point(133, 137)
         Me.txtVorname.Name = "txtVorname"
-        Me.txtVorname.PlaceholderText = "Vorname"
         Me.txtVorname.Size = New System.Drawing.Size(100, 23)
         Me.txtVorname.TabIndex = 4
         '
@@ -1240,7 +1220,6 @@ Partial Class frmParagraph14
         '
         Me.txtDatumAerztlicheBegutachtung.Location = New System.Drawing.Point(196, 134)
         Me.txtDatumAerztlicheBegutachtung.Name = "txtDatumAerztlicheBegutachtung"
-        Me.txtDatumAerztlicheBegutachtung.PlaceholderText = "Datum ärztliche Begutachtung"
         Me.txtDatumAerztlicheBegutachtung.Size = New System.Drawing.Size(100, 23)
         Me.txtDatumAerztlicheBegutachtung.TabIndex = 5
         '

@@ -45,97 +45,97 @@ Partial Public Class frmParagraph99
 
         ' Runs after the visibility and Checked changes above, so the bookmark reflects the final
         ' state of the group.
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
 
     End Sub
 
     Private Sub comAnrede_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comAnrede.SelectedIndexChanged
         ' The gender label always follows the selected salutation.
-        lblGeschlecht.Text = MannOderFrau(sender.selecteditem)
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        lblGeschlecht.Text = Tools.MannOderFrau(sender.selecteditem)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
         ' The holder/applicant bookmark is rewritten after every salutation change, even when its
         ' own selection stays the same.
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(comInhaberBewerber)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(comInhaberBewerber)
     End Sub
     Private Sub comInhaberBewerber_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comInhaberBewerber.SelectedIndexChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub comAllgemeinzustand_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comAllgemeinzustand.SelectedIndexChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub comErnaehrungszustand_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comErnaehrungszustand.SelectedIndexChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub comRegelmaessigkeitPuls_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comRegelmaessigkeitPuls.SelectedIndexChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub comKooperation_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comKooperation.SelectedIndexChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxLeistungstest_CheckedChanged(sender As Object, e As EventArgs) Handles cbxLeistungstest.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxEpworth_CheckedChanged(sender As Object, e As EventArgs) Handles cbxEpworth.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxPhq9_CheckedChanged(sender As Object, e As EventArgs) Handles cbxPhq9.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxMmst_CheckedChanged(sender As Object, e As EventArgs) Handles cbxMmst.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxLabor_CheckedChanged(sender As Object, e As EventArgs) Handles cbxLabor.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxWeitereBefunde_CheckedChanged(sender As Object, e As EventArgs) Handles cbxWeitereBefunde.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxNachforderungen_CheckedChanged(sender As Object, e As EventArgs) Handles cbxNachforderungen.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxNachforderungsverzicht_CheckedChanged(sender As Object, e As EventArgs) Handles cbxNachforderungsverzicht.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxNegativerLeistungstest_CheckedChanged(sender As Object, e As EventArgs) Handles cbxNegativerLeistungstest.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxBehandlergutachten_CheckedChanged(sender As Object, e As EventArgs) Handles cbxBehandlergutachten.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
 
     Private Sub cbxAlltaeglicheAktivitaeten_CheckedChanged(sender As Object, e As EventArgs) Handles cbxAlltaeglicheAktivitaeten.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxKumulation_CheckedChanged(sender As Object, e As EventArgs) Handles cbxKumulation.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxKompensation_CheckedChanged(sender As Object, e As EventArgs) Handles cbxKompensation.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxNichtBewerteteDiagnosen_CheckedChanged(sender As Object, e As EventArgs) Handles cbxNichtBewerteteDiagnosen.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub cbxNachbegutachtung_CheckedChanged(sender As Object, e As EventArgs) Handles cbxNachbegutachtung.CheckedChanged
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     ''' <summary>
@@ -143,37 +143,37 @@ Partial Public Class frmParagraph99
     ''' not on every keystroke.
     ''' </summary>
     Private Sub txtKlientenNummer_Leave(sender As Object, e As EventArgs) Handles txtKlientenNummer.Leave
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub txtDatumAerztlicheBegutachtung_Leave(sender As Object, e As EventArgs) Handles txtDatumAerztlicheBegutachtung.Leave
         ' The text is reformatted before the bookmark update and the age calculation, so both use
         ' the formatted date.
-        sender.Text = AlsDatum(sender.Text)
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        sender.Text = Tools.AlsDatum(sender.Text)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
         ' The age is computed only when both dates are filled in. This handler and the birth date
         ' handler mirror each other, so whichever date is entered second fills the age.
         If txtGeburtsdatum.Text <> "" Then
-            txtKlientenAlter.Text = BerechneAlter(txtGeburtsdatum.Text, txtDatumAerztlicheBegutachtung.Text)
+            txtKlientenAlter.Text = Tools.BerechneAlter(txtGeburtsdatum.Text, txtDatumAerztlicheBegutachtung.Text)
         End If
     End Sub
 
     Private Sub txtGeburtsdatum_Leave(sender As Object, e As EventArgs) Handles txtGeburtsdatum.Leave
         ' Same order as the examination date: format first, then update the bookmark, then compute
         ' the age.
-        sender.Text = AlsDatum(sender.Text)
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        sender.Text = Tools.AlsDatum(sender.Text)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
         If txtDatumAerztlicheBegutachtung.Text <> "" Then
-            txtKlientenAlter.Text = BerechneAlter(txtGeburtsdatum.Text, txtDatumAerztlicheBegutachtung.Text)
+            txtKlientenAlter.Text = Tools.BerechneAlter(txtGeburtsdatum.Text, txtDatumAerztlicheBegutachtung.Text)
         End If
 
     End Sub
     Private Sub txtNachname_Leave(sender As Object, e As EventArgs) Handles txtNachname.Leave
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
     Private Sub txtOrt_Leave(sender As Object, e As EventArgs) Handles txtOrt.Leave
-        AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
+        Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
 End Class

@@ -561,7 +561,6 @@ Partial Class frmParagraph99
         Me.txtBMI.Enabled = False
         Me.txtBMI.Location = New System.Drawing.Point(139, 201)
         Me.txtBMI.Name = "txtBMI"
-        Me.txtBMI.PlaceholderText = "BMI"
         Me.txtBMI.Size = New System.Drawing.Size(39, 23)
         Me.txtBMI.TabIndex = 6
         '
@@ -569,7 +568,6 @@ Partial Class frmParagraph99
         '
         Me.txtKlientenBlutdruckDiastolisch.Location = New System.Drawing.Point(139, 259)
         Me.txtKlientenBlutdruckDiastolisch.Name = "txtKlientenBlutdruckDiastolisch"
-        Me.txtKlientenBlutdruckDiastolisch.PlaceholderText = "Blutdruck"
         Me.txtKlientenBlutdruckDiastolisch.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenBlutdruckDiastolisch.TabIndex = 8
         '
@@ -577,7 +575,6 @@ Partial Class frmParagraph99
         '
         Me.txtKlientenBlutdruckSystolisch.Location = New System.Drawing.Point(139, 230)
         Me.txtKlientenBlutdruckSystolisch.Name = "txtKlientenBlutdruckSystolisch"
-        Me.txtKlientenBlutdruckSystolisch.PlaceholderText = "Blutdruck"
         Me.txtKlientenBlutdruckSystolisch.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenBlutdruckSystolisch.TabIndex = 7
         '
@@ -585,7 +582,6 @@ Partial Class frmParagraph99
         '
         Me.txtKlientenPuls.Location = New System.Drawing.Point(139, 288)
         Me.txtKlientenPuls.Name = "txtKlientenPuls"
-        Me.txtKlientenPuls.PlaceholderText = "Puls"
         Me.txtKlientenPuls.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenPuls.TabIndex = 9
         '
@@ -593,7 +589,6 @@ Partial Class frmParagraph99
         '
         Me.txtKlientenGroesse.Location = New System.Drawing.Point(140, 177)
         Me.txtKlientenGroesse.Name = "txtKlientenGroesse"
-        Me.txtKlientenGroesse.PlaceholderText = "Klientenkörpergröße"
         Me.txtKlientenGroesse.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenGroesse.TabIndex = 5
         '
@@ -601,7 +596,6 @@ Partial Class frmParagraph99
         '
         Me.txtKlientenGewicht.Location = New System.Drawing.Point(140, 148)
         Me.txtKlientenGewicht.Name = "txtKlientenGewicht"
-        Me.txtKlientenGewicht.PlaceholderText = "Klientengewicht"
         Me.txtKlientenGewicht.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenGewicht.TabIndex = 4
         '
@@ -609,7 +603,6 @@ Partial Class frmParagraph99
         '
         Me.txtKlientenAlter.Location = New System.Drawing.Point(140, 36)
         Me.txtKlientenAlter.Name = "txtKlientenAlter"
-        Me.txtKlientenAlter.PlaceholderText = "Klientenalter"
         Me.txtKlientenAlter.Size = New System.Drawing.Size(39, 23)
         Me.txtKlientenAlter.TabIndex = 1
         '
@@ -895,7 +888,6 @@ Partial Class frmParagraph99
         Me.txt_leber_text.Enabled = False
         Me.txt_leber_text.Location = New System.Drawing.Point(1336, 44)
         Me.txt_leber_text.Name = "txt_leber_text"
-        Me.txt_leber_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_leber_text.Size = New System.Drawing.Size(221, 23)
         Me.txt_leber_text.TabIndex = 118
         '
@@ -904,7 +896,6 @@ Partial Class frmParagraph99
         Me.txt_vegetativum_text.Enabled = False
         Me.txt_vegetativum_text.Location = New System.Drawing.Point(1336, 139)
         Me.txt_vegetativum_text.Name = "txt_vegetativum_text"
-        Me.txt_vegetativum_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_vegetativum_text.Size = New System.Drawing.Size(221, 23)
         Me.txt_vegetativum_text.TabIndex = 115
         '
@@ -913,7 +904,6 @@ Partial Class frmParagraph99
         Me.txt_muskelreflexe_text.Enabled = False
         Me.txt_muskelreflexe_text.Location = New System.Drawing.Point(1336, 107)
         Me.txt_muskelreflexe_text.Name = "txt_muskelreflexe_text"
-        Me.txt_muskelreflexe_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_muskelreflexe_text.Size = New System.Drawing.Size(221, 23)
         Me.txt_muskelreflexe_text.TabIndex = 93
         '
@@ -922,7 +912,6 @@ Partial Class frmParagraph99
         Me.txt_extremitaeten_text.Enabled = False
         Me.txt_extremitaeten_text.Location = New System.Drawing.Point(1336, 78)
         Me.txt_extremitaeten_text.Name = "txt_extremitaeten_text"
-        Me.txt_extremitaeten_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_extremitaeten_text.Size = New System.Drawing.Size(221, 23)
         Me.txt_extremitaeten_text.TabIndex = 91
         '
@@ -931,7 +920,6 @@ Partial Class frmParagraph99
         Me.txt_herzlunge_text.Enabled = False
         Me.txt_herzlunge_text.Location = New System.Drawing.Point(1336, 15)
         Me.txt_herzlunge_text.Name = "txt_herzlunge_text"
-        Me.txt_herzlunge_text.PlaceholderText = "Äuffälligkeiten"
         Me.txt_herzlunge_text.Size = New System.Drawing.Size(221, 23)
         Me.txt_herzlunge_text.TabIndex = 77
         '
@@ -939,7 +927,6 @@ Partial Class frmParagraph99
         '
         Me.txtKilometerLeistungJetzt.Location = New System.Drawing.Point(131, 273)
         Me.txtKilometerLeistungJetzt.Name = "txtKilometerLeistungJetzt"
-        Me.txtKilometerLeistungJetzt.PlaceholderText = "jetzige km-Leistung"
         Me.txtKilometerLeistungJetzt.Size = New System.Drawing.Size(65, 23)
         Me.txtKilometerLeistungJetzt.TabIndex = 7
         '
@@ -947,7 +934,6 @@ Partial Class frmParagraph99
         '
         Me.txtKilometerLeistungFrueher.Location = New System.Drawing.Point(131, 246)
         Me.txtKilometerLeistungFrueher.Name = "txtKilometerLeistungFrueher"
-        Me.txtKilometerLeistungFrueher.PlaceholderText = "frühere km-Leistung"
         Me.txtKilometerLeistungFrueher.Size = New System.Drawing.Size(65, 23)
         Me.txtKilometerLeistungFrueher.TabIndex = 6
         '
@@ -955,7 +941,6 @@ Partial Class frmParagraph99
         '
         Me.txtFahrerlaubnisSeit.Location = New System.Drawing.Point(131, 208)
         Me.txtFahrerlaubnisSeit.Name = "txtFahrerlaubnisSeit"
-        Me.txtFahrerlaubnisSeit.PlaceholderText = "Fahrerlaubnis seit"
         Me.txtFahrerlaubnisSeit.Size = New System.Drawing.Size(100, 23)
         Me.txtFahrerlaubnisSeit.TabIndex = 5
         '
@@ -1292,7 +1277,6 @@ Partial Class frmParagraph99
         '
         Me.txtStrasse.Location = New System.Drawing.Point(133, 195)
         Me.txtStrasse.Name = "txtStrasse"
-        Me.txtStrasse.PlaceholderText = "Strasse"
         Me.txtStrasse.Size = New System.Drawing.Size(206, 23)
         Me.txtStrasse.TabIndex = 6
         '
@@ -1300,7 +1284,6 @@ Partial Class frmParagraph99
         '
         Me.txtKlientenNummer.Location = New System.Drawing.Point(133, 51)
         Me.txtKlientenNummer.Name = "txtKlientenNummer"
-        Me.txtKlientenNummer.PlaceholderText = "Klientennummer"
         Me.txtKlientenNummer.Size = New System.Drawing.Size(100, 23)
         Me.txtKlientenNummer.TabIndex = 1
         '
@@ -1308,7 +1291,6 @@ Partial Class frmParagraph99
         '
         Me.txtFahrerlaubnisKlassenSonstige.Location = New System.Drawing.Point(483, 450)
         Me.txtFahrerlaubnisKlassenSonstige.Name = "txtFahrerlaubnisKlassenSonstige"
-        Me.txtFahrerlaubnisKlassenSonstige.PlaceholderText = "sonstige Fahrerlaubnisklassen"
         Me.txtFahrerlaubnisKlassenSonstige.Size = New System.Drawing.Size(300, 23)
         Me.txtFahrerlaubnisKlassenSonstige.TabIndex = 11
         Me.txtFahrerlaubnisKlassenSonstige.Visible = False
@@ -1317,7 +1299,6 @@ Partial Class frmParagraph99
         '
         Me.txtGeburtsdatum.Location = New System.Drawing.Point(133, 166)
         Me.txtGeburtsdatum.Name = "txtGeburtsdatum"
-        Me.txtGeburtsdatum.PlaceholderText = "Geburtsdatum"
         Me.txtGeburtsdatum.Size = New System.Drawing.Size(100, 23)
         Me.txtGeburtsdatum.TabIndex = 5
         '
@@ -1325,7 +1306,6 @@ Partial Class frmParagraph99
         '
         Me.txtOrt.Location = New System.Drawing.Point(193, 224)
         Me.txtOrt.Name = "txtOrt"
-        Me.txtOrt.PlaceholderText = "Ort"
         Me.txtOrt.Size = New System.Drawing.Size(146, 23)
         Me.txtOrt.TabIndex = 8
         '
@@ -1333,7 +1313,6 @@ Partial Class frmParagraph99
         '
         Me.txtPLZ.Location = New System.Drawing.Point(133, 224)
         Me.txtPLZ.Name = "txtPLZ"
-        Me.txtPLZ.PlaceholderText = "PLZ"
         Me.txtPLZ.Size = New System.Drawing.Size(54, 23)
         Me.txtPLZ.TabIndex = 7
         '
@@ -1341,7 +1320,6 @@ Partial Class frmParagraph99
         '
         Me.txtNachname.Location = New System.Drawing.Point(133, 108)
         Me.txtNachname.Name = "txtNachname"
-        Me.txtNachname.PlaceholderText = "Nachname"
         Me.txtNachname.Size = New System.Drawing.Size(100, 23)
         Me.txtNachname.TabIndex = 3
         '
@@ -1349,7 +1327,6 @@ Partial Class frmParagraph99
         '
         Me.txtVorname.Location = New System.Drawing.Point(133, 137)
         Me.txtVorname.Name = "txtVorname"
-        Me.txtVorname.PlaceholderText = "Vorname"
         Me.txtVorname.Size = New System.Drawing.Size(100, 23)
         Me.txtVorname.TabIndex = 4
         '
@@ -1624,7 +1601,6 @@ Partial Class frmParagraph99
         '
         Me.txtDatumAerztlicheBegutachtung.Location = New System.Drawing.Point(196, 161)
         Me.txtDatumAerztlicheBegutachtung.Name = "txtDatumAerztlicheBegutachtung"
-        Me.txtDatumAerztlicheBegutachtung.PlaceholderText = "Datum ärztliche Begutachtung"
         Me.txtDatumAerztlicheBegutachtung.Size = New System.Drawing.Size(100, 23)
         Me.txtDatumAerztlicheBegutachtung.TabIndex = 5
         '

@@ -47,7 +47,6 @@ Partial Class frmRegistrierung
         ' 
         txtEmailAdresse.Location = New Point(128, 143)
         txtEmailAdresse.Name = "txtEmailAdresse"
-        txtEmailAdresse.PlaceholderText = "Bitte geben Sie hier Ihre E-Mailadresse ein"
         txtEmailAdresse.Size = New Size(212, 23)
         txtEmailAdresse.TabIndex = 1
         ' 

@@ -7,8 +7,8 @@ Imports ValdaRex_statisch.Controllers
 Namespace Models
 
     ''' <summary>
-    ''' Maps the program's entities to the tables of the local SQLite file. Lazily loaded related
-    ''' records can only be read while the instance is alive.
+    ''' Maps the program's entities to the tables of the local SQLite file. Related records are
+    ''' loaded only where a query asks for them with Include.
     ''' </summary>
     Public Class ZalleVanProgrammContext
         Inherits DbContext
@@ -53,14 +53,10 @@ Namespace Models
             ' The builder quotes the path where needed, so a path containing ';' or '=' stays a
             ' single Data Source value.
             Dim strSql = New SQLiteConnectionStringBuilder With {
-                .DataSource = GP.PfadProgrammDatenbank
+                .DataSource = GP.PfadProgrammDatenbank.Replace("\", IO.Path.DirectorySeparatorChar)
             }
             optionsBuilder.UseSqlite(strSql.ConnectionString)
-            ' With proxies, the first access to each navigation property runs its own query and
-            ' needs this context still open. Reading one after disposal fails, and touching them
-            ' in a loop issues one query per item. Navigation properties must be Overridable for
-            ' the proxies to intercept them.
-            optionsBuilder.UseLazyLoadingProxies()
+            optionsBuilder.ReplaceService(Of Query.IQueryTranslationPreprocessorFactory, VbStringVergleichPreprocessorFactory)()
 
         End Sub
 

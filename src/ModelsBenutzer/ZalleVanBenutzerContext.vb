@@ -42,12 +42,10 @@ Public Class ZalleVanBenutzerContext
         ' manual quoting.
         Dim sqc = New SQLiteConnectionStringBuilder
         With sqc
-            .DataSource = ProgrammParameter.PfadBenutzerDatenbank
+            .DataSource = ProgrammParameter.PfadBenutzerDatenbank.Replace("\", IO.Path.DirectorySeparatorChar)
         End With
         optionsBuilder.UseSqlite(sqc.ConnectionString)
-        ' Lazy-loading proxies need the navigation properties to be Overridable. A navigation
-        ' touched after this context is disposed cannot load and throws.
-        optionsBuilder.UseLazyLoadingProxies(True)
+        optionsBuilder.ReplaceService(Of Query.IQueryTranslationPreprocessorFactory, Models.VbStringVergleichPreprocessorFactory)()
     End Sub
 
     ''' <summary>

@@ -5,9 +5,8 @@ Namespace My
         ''' <summary>
         ''' Wird beim Laden der Klasse ausgelöst
         ''' </summary>
-        Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.ApplyApplicationDefaultsEventArgs) Handles Me.ApplyApplicationDefaults
-            ' Despite its name, this handles ApplyApplicationDefaults, not Startup. The End
-            ' statements below stop the process at once, so the Shutdown handler's logging and
+        Private Sub MyApplication_Startup(ByVal sender As Object, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs) Handles Me.Startup
+            ' The End statements below stop the process at once, so the Shutdown handler's logging and
             ' cleanup do not run on those exits.
             Dim varTest As cTest = New cTest
 
@@ -58,32 +57,32 @@ Namespace My
             ' The single-instance setting sends a second start to StartupNextInstance instead, so
             ' this only matters for instances that setting did not catch.
             AnzahltZallevanProzesse = cToolsLokal.BeendeAlleZallevanProzesse()
-            varLog.Loggen(CStr(AnzahltZallevanProzesse) & " ZalleVan-Instanzen wurden beendet.", Modul:="F", curFunktion:="Laden und Konfigurieren")
+            varLog.Loggen(CStr(AnzahltZallevanProzesse) & " ZalleVan-Instanzen wurden beendet.", PiStatusort:="F", PiUeberschrift:="Laden und Konfigurieren")
 
 
             ' Gibt es Word auf diesem Computer ?
-            varLog.Loggen("Prüfung, ob Word installiert ist.", Modul:="F", curFunktion:="Laden und Konfigurieren")
+            varLog.Loggen("Prüfung, ob Word installiert ist.", PiStatusort:="F", PiUeberschrift:="Laden und Konfigurieren")
             ' When Word is missing, this exit only logs and shows no message, so the program
             ' closes without telling the user.
             If cToolsLokal.IstWordInstalliert() = False Then
                 varLog.Loggen("Microsoft Word ist Voraussetzung für dieses Programm. Leider konnte keine Installation von Microsoft Word gefunden werden. Das Programm wird deshalb geschlossen.", "ApplicationEvents.MyApplication_Startup", "Fehler")
                 End
             Else
-                varLog.Loggen("Word ist installiert.", Modul:="F", curFunktion:="Laden und Konfigurieren")
+                varLog.Loggen("Word ist installiert.", PiStatusort:="F", PiUeberschrift:="Laden und Konfigurieren")
             End If
 
 
-            varLog.Loggen("Beenden alter (Hintergrund-)Word-Instanzen.", Modul:="F", curFunktion:="Laden und Konfigurieren")
+            varLog.Loggen("Beenden alter (Hintergrund-)Word-Instanzen.", PiStatusort:="F", PiUeberschrift:="Laden und Konfigurieren")
             ' The Word check above runs first, so leftover Word processes are only ended when Word
             ' is installed.
             AnzahltProzesse = cToolsLokal.BeendeProzess("WINWORD", True)
-            varLog.Loggen(CStr(AnzahltProzesse) & " Word-Instanzen wurden beendet.", Modul:="F", curFunktion:="Laden und Konfigurieren")
+            varLog.Loggen(CStr(AnzahltProzesse) & " Word-Instanzen wurden beendet.", PiStatusort:="F", PiUeberschrift:="Laden und Konfigurieren")
 
 
             'TempTabellen leeren.
-            varLog.Loggen("Temp-Tabellen werden geleert.", Modul:="F", curFunktion:="Laden und Konfigurieren")
+            varLog.Loggen("Temp-Tabellen werden geleert.", PiStatusort:="F", PiUeberschrift:="Laden und Konfigurieren")
             cToolsLokal.TabellenAufraeumen()
-            varLog.Loggen("Temp-Tabellen wurden geleert.", Modul:="F", curFunktion:="Laden und Konfigurieren")
+            varLog.Loggen("Temp-Tabellen wurden geleert.", PiStatusort:="F", PiUeberschrift:="Laden und Konfigurieren")
 
             ' Version an Titelleiste anhängen
             mdiHaupt.Text = $"{mdiHaupt.Text} (Programmversion={cProgrammParameterLokal.SoftwareVersion}, Dokumentenversion={cProgrammParameterLokal.DokumentenVersion})"
@@ -95,7 +94,7 @@ Namespace My
                 ' mode the licence is never checked.
                 Dim varLizenz As New cLizenz
                 If varLizenz.StartIstErlaubt = False Then
-                    varLog.Loggen("Start der Software wird abgebrochen.", Modul:="F", curFunktion:="Lizenzprüfung")
+                    varLog.Loggen("Start der Software wird abgebrochen.", PiStatusort:="F", PiUeberschrift:="Lizenzprüfung")
                     End
                 End If
             End If
