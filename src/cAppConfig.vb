@@ -138,8 +138,11 @@ Public Class cAppConfig
                     Dim mySettings As KeyValueConfigurationCollection = CType(oConfig.GetSection(oSection.SectionInformation.Name), AppSettingsSection).Settings
 
                     If mySettings.AllKeys.Contains(piSchluesselName) Then
-                        mySettings(piSchluesselName).Value = piSchluesselWert
-                        oConfig.Save(ConfigurationSaveMode.Modified)
+                        ' Written through a freshly opened configuration: under Mono, saving the one whose
+                        ' sections were enumerated drops every other section from the file.
+                        Dim oConfigNeu As Configuration = ConfigurationManager.OpenExeConfiguration(ConfigurationUserLevel.None)
+                        CType(oConfigNeu.GetSection(oSection.SectionInformation.Name), AppSettingsSection).Settings(piSchluesselName).Value = piSchluesselWert
+                        oConfigNeu.Save(ConfigurationSaveMode.Modified)
                         ' Without the refresh, later ConfigurationManager reads would still return
                         ' the cached old value.
                         ConfigurationManager.RefreshSection(oSection.SectionInformation.Name)

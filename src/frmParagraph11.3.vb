@@ -96,7 +96,7 @@ Partial Public Class frmParagraph11
         Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
 
-    Private Sub frmParagraph11_Load(sender As Object, e As EventArgs)
+    Private Sub frmParagraph11_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim ToolsLoad As New cTools
         ToolsLoad.FormularfelderEinlesenUndSetzenAusDB(Me, "")
         ' The save menu entry is enabled only while this form is open. Closing it through the

@@ -45,11 +45,10 @@ Partial Public Class frmParagraph11
 
     ''' <summary>
     ''' These three are plain Private fields, not WithEvents, so no Handles clause can bind to their
-    ''' events. They hold Nothing until assigned, and reading a member through one before that
-    ''' throws a NullReferenceException.
+    ''' events. They are created with the form, before its controls raise events.
     ''' </summary>
-    Private Tools As cTools
-    Private Dialog As cDialog
-    Private ProgrammParameter As cProgrammParameter
+    Private Tools As New cTools
+    Private Dialog As New cDialog
+    Private ProgrammParameter As New cProgrammParameter
 
 End Class

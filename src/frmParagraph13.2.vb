@@ -423,7 +423,7 @@ Partial Public Class frmParagraph13
 
     End Sub
 
-    Private Sub frmParagraph13_Load(sender As Object, e As EventArgs)
+    Private Sub frmParagraph13_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         Dim _cTools As New cTools
 

@@ -24,16 +24,15 @@ Partial Public Class frmParagraph13
     Friend WithEvents btnGutachtenErstellen As Button
 
     ''' <summary>
-    ''' Tools, Dialog and ProgrammParameter are not declared WithEvents and get no value here. They
-    ''' stay Nothing until they are assigned, and calling a member on one before that throws a
-    ''' NullReferenceException.
+    ''' Tools, Dialog and ProgrammParameter are not declared WithEvents. They are created with the
+    ''' form, before its controls raise events.
     ''' </summary>
-    Private Tools As cTools
+    Private Tools As New cTools
     ''' <summary> Die Klasse mit den häufig gebrauchten Dialogen.
     ''' </summary>
-    Private Dialog As cDialog
+    Private Dialog As New cDialog
 
     ''' <summary>Die Programm-Parameter-Klasse.</summary>
-    Private ProgrammParameter As cProgrammParameter
+    Private ProgrammParameter As New cProgrammParameter
 
 End Class

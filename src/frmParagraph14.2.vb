@@ -177,7 +177,7 @@ Partial Public Class frmParagraph14
     Private Sub cbxDauermedikation_CheckedChanged(sender As Object, e As EventArgs) Handles cbxDauermedikation.CheckedChanged
         Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
     End Sub
-    Private Sub frmParagraph14_Load(sender As Object, e As EventArgs)
+    Private Sub frmParagraph14_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         'Decl
         Dim oTools As New cTools

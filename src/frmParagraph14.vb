@@ -9,10 +9,9 @@ Partial Public Class frmParagraph14
 
     ''' <summary>
     ''' These three fields are not WithEvents, so no Handles clause can bind to their events.
-    ''' Nothing in this declaration creates them, so each is Nothing until it is assigned, and any
-    ''' use before that throws a NullReferenceException.
+    ''' They are created with the form, before its controls raise events.
     ''' </summary>
-    Private Tools As cTools
-    Private Dialog As cDialog
-    Private ProgrammParameter As cProgrammParameter
+    Private Tools As New cTools
+    Private Dialog As New cDialog
+    Private ProgrammParameter As New cProgrammParameter
 End Class

@@ -155,7 +155,7 @@ Partial Public Class frmParagraph99
 
 #Region "Aktuelle Dialogeingaben an das Hauptmenü weitergeben"
 
-    Private Sub frmParagraph99_Load(sender As Object, e As EventArgs)
+    Private Sub frmParagraph99_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         'Die Dialogelemente mit Daten befüllen
         Dim Tools As New ValdaRex_statisch.cTools
         Tools.FormularfelderEinlesenUndSetzenAusDB(Me, "")

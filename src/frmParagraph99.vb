@@ -114,13 +114,12 @@ Partial Public Class frmParagraph99
     Friend WithEvents txtSuchbegriff As TextBox
 
     ''' <summary>
-    ''' Dim at class level declares Private fields. These three have no initializer, so each one is
-    ''' Nothing until it is assigned, and using a member before then throws a
-    ''' NullReferenceException. They are not WithEvents, so Handles clauses cannot bind to their
+    ''' Dim at class level declares Private fields. These three are created with the form, before
+    ''' its controls raise events. They are not WithEvents, so Handles clauses cannot bind to their
     ''' events.
     ''' </summary>
-    Dim Tools As cTools
-    Dim Dialog As cDialog
-    Dim ProgrammParameter As cProgrammParameter
+    Dim Tools As New cTools
+    Dim Dialog As New cDialog
+    Dim ProgrammParameter As New cProgrammParameter
 
 End Class

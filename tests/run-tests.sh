@@ -2,10 +2,10 @@
 # Baut ZalleVan samt Daten und Tests und führt die Tests unter Mono und Xvfb aus.
 set -eu
 cd "$(dirname "$0")"
-dotnet build -nologo -v q ZalleVan.Tests.vbproj
+dotnet build -nologo -v q -clp:ErrorsOnly ZalleVan.Tests.vbproj
 export MONO_IOMAP=all LANG=de_DE.UTF-8
 runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
 rc=0
-xvfb-run -a mono "$runner" bin/Debug/net48/ZalleVan.Tests.dll -xml bin/ergebnis.xml || rc=$?
+xvfb-run -a mono "$runner" bin/Debug/net48/ZalleVan.Tests.dll -noshadow -xml bin/ergebnis.xml || rc=$?
 python3 -c "import xml.etree.ElementTree as E; a=E.parse('bin/ergebnis.xml').getroot().find('assembly'); print(f\"{a.get('passed')} passed, {a.get('failed')} failed\")"
 exit $rc

@@ -6,7 +6,8 @@ Namespace Models
 
     ''' <summary>
     ''' EF Core 3.1 übersetzt den Visual-Basic-Stringvergleich (Operators.CompareString(a, b, _) = 0 bzw. &lt;&gt; 0)
-    ''' nicht. Diese Vorverarbeitung macht daraus a = b bzw. a &lt;&gt; b, bevor EF die Abfrage übersetzt.
+    ''' und VBs "a Is/IsNot Nothing" (Vergleich von CObj(a) mit Nothing) nicht. Diese Vorverarbeitung macht daraus
+    ''' a = b bzw. a &lt;&gt; b, bevor EF die Abfrage übersetzt.
     ''' </summary>
     Public Class VbStringVergleichVisitor
         Inherits ExpressionVisitor
@@ -20,6 +21,13 @@ Namespace Models
                 Dim Links = Visit(Aufruf.Arguments(0))
                 Dim Rechts = Visit(Aufruf.Arguments(1))
                 Return If(node.NodeType = ExpressionType.Equal, Expression.Equal(Links, Rechts), Expression.NotEqual(Links, Rechts))
+            End If
+            Dim Objekt = TryCast(node.Left, UnaryExpression)
+            If (node.NodeType = ExpressionType.Equal OrElse node.NodeType = ExpressionType.NotEqual) AndAlso
+                Objekt IsNot Nothing AndAlso Objekt.NodeType = ExpressionType.Convert AndAlso Objekt.Type Is GetType(Object) AndAlso
+                Null IsNot Nothing AndAlso Null.Value Is Nothing AndAlso Not Objekt.Operand.Type.IsValueType Then
+                Dim Wert = Visit(Objekt.Operand)
+                Return Expression.MakeBinary(node.NodeType, Wert, Expression.Constant(Nothing, Wert.Type))
             End If
             Return MyBase.VisitBinary(node)
         End Function
