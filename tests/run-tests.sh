@@ -4,7 +4,9 @@ set -eu
 cd "$(dirname "$0")"
 dotnet build -nologo -v q -clp:ErrorsOnly ZalleVan.Tests.vbproj
 export MONO_IOMAP=all LANG=de_DE.UTF-8
-runner="${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
+# Der Runner liegt neben den Tests, damit Application.StartupPath wie beim Programm dessen Ordner ist.
+cp -r "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/." bin/Debug/net48/
+runner=bin/Debug/net48/xunit.console.exe
 rc=0
 xvfb-run -a mono "$runner" bin/Debug/net48/ZalleVan.Tests.dll -noshadow -xml bin/ergebnis.xml || rc=$?
 python3 -c "import xml.etree.ElementTree as E; a=E.parse('bin/ergebnis.xml').getroot().find('assembly'); print(f\"{a.get('passed')} passed, {a.get('failed')} failed\")"
