@@ -18,6 +18,10 @@ Public Module Testumgebung
             Dim Fehler As New cFehler
             Call New cAppConfig().SetzeSchluesselWert("AblageortBenutzerspezifischeDaten", _Ordner, Fehler)
             Assert.Equal(0, Fehler.Fehlercode)
+            Dim Adresse = $"http://127.0.0.1:{Environment.GetEnvironmentVariable("ZALLEVAN_SERVERPORT")}/"
+            For Each Schluessel In {"PHPSkriptAdresse=", "LizenzPHPSkriptAdresse=lizenz.php", "LogdateiPHPSkriptAdresse=empfange_logdatei.php", "EmailPHPSkriptAdresse=sende_email.php"}
+                Call New cAppConfig().SetzeSchluesselWert(Schluessel.Split("="c)(0), Adresse & Schluessel.Split("="c)(1), Fehler)
+            Next
             cProgrammParameter.DebugModus = True
         End If
         Return _Ordner

@@ -3,6 +3,11 @@
 set -eu
 cd "$(dirname "$0")"
 dotnet build -nologo -v q -clp:ErrorsOnly ZalleVan.Tests.vbproj
+dotnet build -nologo -v q -clp:ErrorsOnly ../stubs/Server/ZalleVanServer.vbproj
+# Eigener Stand-in-Webserver für diesen Lauf: freier Port, leerer Ordner; Testumgebung richtet die Adressen darauf aus.
+export ZALLEVAN_SERVERORDNER=$(mktemp -d) ZALLEVAN_SERVERPORT=$(python3 -c "import socket; s=socket.socket(); s.bind(('127.0.0.1',0)); print(s.getsockname()[1])")
+mono ../stubs/Server/bin/Debug/net48/ZalleVanServer.exe "$ZALLEVAN_SERVERPORT" "$ZALLEVAN_SERVERORDNER" > "$ZALLEVAN_SERVERORDNER.log" 2>&1 &
+trap 'kill $! 2>/dev/null' EXIT
 export MONO_IOMAP=all LANG=de_DE.UTF-8
 # Der Runner liegt neben den Tests, damit Application.StartupPath wie beim Programm dessen Ordner ist.
 cp -r "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/." bin/Debug/net48/
