@@ -59,6 +59,7 @@ Public Class cUpdater
                                              piVersion.VersionenDokumenteOnline(i).VersionNummer.ToString, MeinFehler.Fehlermeldung),
                                              MsgBoxStyle.Exclamation,
                                              "Fehler")
+                        poFehler = MeinFehler
                         Exit Sub
                     End If
 
@@ -187,6 +188,7 @@ Public Class cUpdater
             ' Funktion SQL-Befehle ausführen
 
             SQLBefehleAusfuehren(lSQLBefehle, MeinFehler)
+            poFehler = MeinFehler
 
             ' Und logging auch
 
@@ -391,7 +393,7 @@ Public Class cUpdater
             startInfo.UseShellExecute = False
             startInfo.CreateNoWindow = False
             startInfo.WindowStyle = ProcessWindowStyle.Normal ' Fensterstil festlegen
-            startInfo.WorkingDirectory = MeineProgrammParameter.PfadDownloads
+            startInfo.WorkingDirectory = MeineProgrammParameter.PfadDownloads.Replace("\", IO.Path.DirectorySeparatorChar)
 
             Try
                 ' Prozess starten

@@ -191,7 +191,7 @@ Public Class cVorpruefungen
                     If MeinFehler.Fehlercode = 0 Then
                         MsgBox(String.Format("Das Dokumenten-Update auf Version {0} konnte erfolgreich durchgeführt werden.", MeineVersion.VersionDokumenteOnline), MsgBoxStyle.Information, "Update erfolgreich")
                     Else
-                        MsgBox(String.Format("Das Dokumenten-Update auf Version {0} schlug fehl. Die Fehlermeldung lautet: {1}.", MeineVersion.VersionDokumenteOnline, MeinFehler.Fehlermeldung), MsgBoxStyle.Information, "Update fehlgeschlagen")
+                        MsgBox(String.Format("Das Programm-Update auf Version {0} schlug fehl. Die Fehlermeldung lautet: {1}.", MeineVersion.VersionProgrammOnlineAlsString, MeinFehler.Fehlermeldung), MsgBoxStyle.Information, "Update fehlgeschlagen")
                     End If
                 End If
             End If

@@ -102,12 +102,16 @@ Public Class cZip
                     Dim zeitstempel As String = mytools.DatumHeute("yyyyMMddHHmmss")
                     Dim zielOrdner2 = Path.Combine(ordnerPfad, "Sicherung")
                     Dim sourceFile = Path.Combine(extrahierterPfad)
-                    Dim zielFile = Path.Combine(ordnerPfad, "Sicherung", name & "_" & zeitstempel & erweiterung)
+                    Dim zielFile = Path.Combine(ordnerPfad, "Sicherung", name & "_" & zeitstempel & If(zaehler > 1, "_" & zaehler, "") & erweiterung)
                     ' Zielordner erstellen, falls er nicht existiert
                     If Not Directory.Exists(zielOrdner2) Then
                         Directory.CreateDirectory(zielOrdner2)
                     End If
-                    File.Move(sourceFile, zielFile)
+                    If File.Exists(zielFile) Then
+                        zaehler += 1
+                    Else
+                        File.Move(sourceFile, zielFile)
+                    End If
                 End While
 
                 ' 3.5. Ordner erstellen

@@ -604,7 +604,7 @@ Public Class mdiHaupt
                            vbInformation,
                            "Update erfolgreich")
                 Else
-                    MsgBox($"Das Dokumenten-Update auf Version {MeineVersion.VersionDokumenteOnline} schlug fehl. Die Fehlermeldung lautet: {MeinFehler.Fehlermeldung}.",
+                    MsgBox($"Das Programm-Update auf Version {MeineVersion.VersionProgrammOnlineAlsString} schlug fehl. Die Fehlermeldung lautet: {MeinFehler.Fehlermeldung}.",
                            vbInformation,
                            "Update fehlgeschlagen")
                 End If
@@ -636,11 +636,11 @@ Public Class mdiHaupt
 
                 'Je nach Erfolg/Misserfolg eine MsgBox ausgeben
                 If MeinFehler.Fehlercode = 0 Then
-                    MsgBox($"Das Dokumenten-Update auf Version {MeineVersion.VersionDokumenteOnline} konnte erfolgreich durchgeführt werden.",
+                    MsgBox($"Das Dokumenten-Update auf Version {MeineVersion.VersionenDokumenteOnline(0).versionString} konnte erfolgreich durchgeführt werden.",
                            vbInformation,
                            "Update erfolgreich")
                 Else
-                    MsgBox($"Das Dokumenten-Update auf Version {MeineVersion.VersionDokumenteOnline} schlug fehl. Die Fehlermeldung lautet: {MeinFehler.Fehlermeldung}.",
+                    MsgBox($"Das Dokumenten-Update auf Version {MeineVersion.VersionenDokumenteOnline(0).versionString} schlug fehl. Die Fehlermeldung lautet: {MeinFehler.Fehlermeldung}.",
                            vbInformation,
                            "Update fehlgeschlagen")
                 End If
