@@ -18,6 +18,7 @@ Public Class UpdateTests
                                                        "DokumenteUpdatepruefungBeiStart", "PHPSkriptAdresse", "EmailPHPSkriptAdresse"}
     Private ReadOnly Vorher As New Dictionary(Of String, String)
     Private ReadOnly Serverdateien As New List(Of String)
+    Private Shared ReadOnly Datenordner As New List(Of String)
     Private ReadOnly Serverordner As String = Environment.GetEnvironmentVariable("ZALLEVAN_SERVERORDNER")
 
     Public Sub New()
@@ -34,6 +35,10 @@ Public Class UpdateTests
         For Each Datei In Serverdateien
             File.Delete(Datei)
         Next
+        For Each Verzeichnis In Datenordner
+            Directory.Delete(Verzeichnis, True)
+        Next
+        Datenordner.Clear()
     End Sub
 
     ' Auf Updates prüfen (Menü) und die Prüfungen beim Start ------------------------------------------------------------
@@ -115,16 +120,16 @@ Public Class UpdateTests
     ' Programm-Update -----------------------------------------------------------------------------------------------------
 
     ''' <summary>
-    ''' Das Programm-Update endet mit End. Darum läuft es in einem zweiten Testprozess (derselbe Test mit gesetzter
-    ''' Umgebungsvariable); dieser Prozess prüft danach, was das Setup hinterließ, und startet die Vorprüfungen neu.
+    ''' Das Programm-Update endet mit End. Darum läuft der Start mit dem Update in einem zweiten Testprozess (derselbe
+    ''' Test mit gesetzter Umgebungsvariable); dieser Prozess prüft danach, was das Setup hinterließ, und startet neu.
     ''' </summary>
     <Fact>
     Public Sub Programmupdate_startet_setup_und_installiert_dokumente_zip_beim_naechsten_Start()
         Dim Kind = Environment.GetEnvironmentVariable(Kindvariable)
         If Kind IsNot Nothing Then
             Call New cAppConfig().SetzeSchluesselWert("AblageortBenutzerspezifischeDaten", Kind, New cFehler)
-            Using Meldung As New Meldungen With {.Antwort = DialogResult.Yes}, Haupt As New mdiHaupt
-                Haupt.AufUpdatesPrüfenToolStripMenuItem.PerformClick()
+            Using Meldung As New Meldungen With {.Antwort = DialogResult.Yes}
+                Call New cVorpruefungen().starteVorpruefungen(False, New cFehler)
                 Assert.Fail("Das Programm lief nach dem Update weiter: " & String.Join(" | ", Meldung.Texte))
             End Using
         End If
@@ -135,6 +140,7 @@ Public Class UpdateTests
                                 "Datenbank/update.sql", "-- zum Programm 1.0.1.0" & vbLf &
                                 "INSERT INTO begutachtendestelle(begutachtendestelle_bezeichnung, begutachtendestelle_dateiname) VALUES ('Begutachtungsstelle West','Begutachtungsstelle_West.docx');"})
         LegeAufServer("Programm_1.0.1.0.zip", {"setup.exe", Setupprogramm(), "dokumente.zip", DokumenteZip})
+        Call New cAppConfig().SetzeSchluesselWert("ProgrammUpdatepruefungBeiStart", "True", New cFehler)
 
         Dim Ausgabe As New Text.StringBuilder
         Dim Start As New ProcessStartInfo("mono", $"""{Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "xunit.console.exe")}"" ""{GetType(UpdateTests).Assembly.Location}"" -noshadow -method ""{GetType(UpdateTests).FullName}.{NameOf(Programmupdate_startet_setup_und_installiert_dokumente_zip_beim_naechsten_Start)}""") With {
@@ -153,7 +159,8 @@ Public Class UpdateTests
         Assert.Equal("/silent", File.ReadAllText(Path.Combine(Downloads, "setup_lief.txt")))
         Assert.True(File.Exists(Path.Combine(Downloads, "dokumente.zip")))
 
-        ' Nächster Start
+        ' Nächster Start, das Setup hat die neue Version installiert
+        File.Delete(Serverdateien.Single)
         Dim Ergebnis As Boolean, Fehler As New cFehler
         Using Meldung As New Meldungen
             Call New cVorpruefungen().starteVorpruefungen(Ergebnis, Fehler)
@@ -186,6 +193,16 @@ Public Class UpdateTests
         End Using
         Assert.Equal({True, False}, Sichtbar.Take(2).ToArray)
         Assert.Equal("kein Setup", File.ReadAllText(Path.Combine(Daten, "Downloads", "liesmich.txt")))
+
+        ' Dasselbe beim Start
+        Call New cAppConfig().SetzeSchluesselWert("ProgrammUpdatepruefungBeiStart", "True", New cFehler)
+        Dim Ergebnis As Boolean, Fehler As New cFehler
+        Using Meldung As New Meldungen With {.Antwort = DialogResult.Yes}
+            Call New cVorpruefungen().starteVorpruefungen(Ergebnis, Fehler)
+            Assert.Equal(4, Meldung.Texte.Count)
+            Assert.Contains("Das Programm-Update auf Version 1.0.1.0 schlug fehl.", Meldung.Texte(3))
+        End Using
+        Assert.True(Ergebnis)
     End Sub
 
     ' Dokumente-Update ----------------------------------------------------------------------------------------------------
@@ -193,6 +210,7 @@ Public Class UpdateTests
     <Fact>
     Public Sub Dokumenteupdate_installiert_jede_neuere_Version_mit_Sicherung_und_Datenbankupdate()
         Dim Daten = EigeneBenutzerdaten()
+        LegeAufServer("Dokumente_1.zip", Dokumente(1, "Gutachten nach §11, Version 1"))
         LegeAufServer("Dokumente_2.zip", Dokumente(2, "Gutachten nach §11, Version 2"))
         LegeAufServer("Dokumente_3.zip", Dokumente(3, "Gutachten nach §11, Version 3"))
         ' Sicherungen mit den Zeitstempeln der nächsten Sekunden gibt es schon, wie nach zwei Versionen in derselben Sekunde.
@@ -216,6 +234,7 @@ Public Class UpdateTests
             Dim Stellen = Db.Begutachtendestelles.Select(Function(b) b.BegutachtendestelleBezeichnung).ToArray
             Assert.Contains("Stelle zu Version 2", Stellen)
             Assert.Contains("Stelle zu Version 3", Stellen)
+            Assert.DoesNotContain("Stelle zu Version 1", Stellen)
         End Using
         Assert.Equal("3", Wert("DokumentenVersion"))
         Assert.Empty(Directory.GetFiles(Path.Combine(Daten, "Downloads")))
@@ -267,6 +286,7 @@ Public Class UpdateTests
     ''' <summary>Frische Kopie der Benutzerdaten, als Ablageort eingetragen (Dispose trägt den alten wieder ein).</summary>
     Private Shared Function EigeneBenutzerdaten() As String
         Dim Ordner = Path.Combine(Path.GetTempPath(), "ZalleVanUpdate_" & Guid.NewGuid.ToString("N"), "ZalleVan")
+        Datenordner.Add(Path.GetDirectoryName(Ordner))
         ZipFile.ExtractToDirectory(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ZalleVan_Benutzerdaten.zip"), Ordner)
         Call New cAppConfig().SetzeSchluesselWert("AblageortBenutzerspezifischeDaten", Ordner, New cFehler)
         Return Ordner
@@ -319,6 +339,7 @@ Public Class UpdateTests
             Baugruppe.SetEntryPoint(Haupt)
             Baugruppe.Save("setup.exe")
             _Setup = File.ReadAllBytes(Path.Combine(Ordner, "setup.exe"))
+            Directory.Delete(Ordner, True)
         End If
         Return _Setup
     End Function
