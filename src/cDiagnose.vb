@@ -494,8 +494,8 @@ Public Class cDiagnose
     ''' <summary>
     ''' Returns the new stored value for the diagnosis check list after the selected item's check
     ''' mark changed, but does not store it. With no selected item, the current value is returned
-    ''' unchanged. lblDiagnosen is looked up with Controls.Item, which only sees direct children of
-    ''' the form. Its text is built by AktualisiereDiagnoseLabel from HoleAktuellenDialogInhaltDB,
+    ''' unchanged. lblDiagnosen is searched on the whole form, nested containers included. Its text
+    ''' is built by AktualisiereDiagnoseLabel from HoleAktuellenDialogInhaltDB,
     ''' not from the value returned here.
     ''' </summary>
     Public Function SetzeDiagnosen(ByRef PiDiagnosenCheckedlistbox As CheckedListBox) As String
@@ -546,7 +546,7 @@ Public Class cDiagnose
         End If
 
         'Diagnosenanzeigelabel aktualisieren
-        MeineTools.ErmittleForm(PiDiagnosenCheckedlistbox).Controls.Item("lblDiagnosen").Text = AktualisiereDiagnoseLabel(PiDiagnosenCheckedlistbox)
+        MeineTools.ErmittleForm(PiDiagnosenCheckedlistbox).Controls.Find("lblDiagnosen", True)(0).Text = AktualisiereDiagnoseLabel(PiDiagnosenCheckedlistbox)
 
         Return strFormularfeldwert
 

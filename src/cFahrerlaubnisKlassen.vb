@@ -134,7 +134,7 @@ Public Class cFahrerlaubnisKlassen
                         arrControls = objForm.Controls.Find("txtFahrerlaubnisKlassenSonstige", True)
                         arrControls(0).Visible = False
                         arrControls(0).Text = ""
-                        objTools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(PiCheckedListboxFahrerlaubnisKlassen)
+                        objTools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(arrControls(0))
 
                     End If
                 Else

@@ -43,7 +43,7 @@ Public Class cPruefungen
 
         Using contextProgramm As New ZalleVanProgrammContext
 
-            Dim _Textmarken = contextProgramm.Aktuelletextmarkes
+            Dim _Textmarken = contextProgramm.Aktuelletextmarkes.ToList
 
             ' Each current placeholder adds one row, flagged or not.
             For Each tm In _Textmarken

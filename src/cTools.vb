@@ -567,7 +567,7 @@ Public Class cTools
             poFehler = MeineFehler
 
             ' After writing, only the tab page that was selected stays visible.
-            AktuellTabPage.Visible = True
+            meinTabControl.SelectedTab = AktuellTabPage
 
             For Each TabPageitem In meinTabControl.TabPages
                 If CType(TabPageitem, TabPage).Name <> AktuellTabPage.Name Then

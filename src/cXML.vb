@@ -450,7 +450,7 @@ Public Class cXML
             ' Making the page visible and selecting it changes the open form while saving, and it
             ' means the "visible" attribute written for a tab page is always True.
             xTabPage.Visible = True
-            xTabPage.Select()
+            CType(xTabPage.Parent, TabControl).SelectedTab = xTabPage
             piXMLWriter.WriteStartElement("tabpage")
             piXMLWriter.WriteAttributeString("name", piControl.Name)
             piXMLWriter.WriteAttributeString("enabled", piControl.Enabled)

@@ -557,6 +557,7 @@ Public Class mdiHaupt
     Private Sub NeuesGutachtenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles NeuesGutachtenToolStripMenuItem.Click
         ' The Load handler reads neither sender nor e, so passing Nothing changes nothing there.
         mdiHaupt_Load(Nothing, Nothing)
+        GutachtenSpeichernToolStripMenuItem.Enabled = False
     End Sub
 
     Private Sub HandbuchÖffnenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HandbuchÖffnenToolStripMenuItem.Click

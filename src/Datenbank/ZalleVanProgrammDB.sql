@@ -126,6 +126,7 @@ INSERT INTO f VALUES
 ('lblFahrerlaubnisKlassen','Label','11,13,14,99'),
 ('lblGeschlecht','Label','11,13,14,99');
 INSERT INTO formularfeld(formularfeld_name, formularfeld_art) SELECT n, a FROM f ORDER BY rowid;
+UPDATE formularfeld SET formularfeld_hilfetext = 'Datum im Format TT.MM.JJJJ' WHERE formularfeld_name IN ('txtGeburtsdatum','txtDatumAerztlicheBegutachtung');
 INSERT INTO formularfeldzugutachtenart(formularfeld_id, gutachtenart_id)
 SELECT ff.formularfeld_id, ga.gutachtenart_id FROM f JOIN formularfeld ff ON ff.formularfeld_name = f.n
 JOIN gutachtenart ga ON instr(',' || f.g || ',', ',' || ga.gutachtenart_paragraph || ',') > 0 ORDER BY ff.formularfeld_id, ga.gutachtenart_id;
