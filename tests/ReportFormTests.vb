@@ -106,8 +106,7 @@ Public Class ReportFormTests
         Using Meldung As New Meldungen With {.Antwort = DialogResult.No}
             Dim Haupt = Hauptfenster()
             Dim Formular = UeberGutachtenart("§14")
-            FuellePflichtfelder(Formular, "Befund")
-            Feld(Of ComboBox)(Formular, "comAnrede").SelectedIndex = -1
+            FuellePflichtfelder(Formular, "Befund", Anrede:=Nothing)
             Haupt.GetType.GetMethod("btnWord_Click", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Haupt, {Haupt.btnWord, EventArgs.Empty})
 
             Dim Ergebnis = Application.OpenForms.OfType(Of frmPruefungsergebnis).Single
@@ -240,6 +239,7 @@ Public Class ReportFormTests
             Tippe(Formular, "txtSuchbegriff", "")
             Waehle(Formular, "comDiagnoseGruppe", "Alles")
             Assert.Equal({"Diabetes mellitus (Zucker)", "Epilepsie (Anfall)"}, Liste.CheckedItems.Cast(Of Object).Select(Function(i) Liste.GetItemText(i)))
+            ' cDialogs eigener Weg für clbDiagnosen (cDiagnose.SetzeDiagnosen) setzt das Label in der Registerkarte.
             Liste.SelectedIndex = 2
             Liste.SetItemChecked(2, False)
             Call New cTools().AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(Liste)
@@ -271,6 +271,8 @@ Public Class ReportFormTests
         Using Meldung As New Meldungen With {.Antwort = DialogResult.Cancel}
             Dim Formular = UeberGutachtenart("§13")
             FuellePflichtfelder(Formular, "Abbruch")
+            Feld(Of CheckBox)(Formular, "cbxWeitereUntersuchungen").Checked = True
+            Feld(Of CheckBox)(Formular, "cbxLeistungstest").Checked = True
             Feld(Of Button)(Formular, "btnGutachtenErstellen").PerformClick()
             Assert.Contains("werden abgebrochen", Meldung.Texte.Last)
             Assert.Empty(Directory.GetFiles(Parameter.PfadGespeicherteRohgutachten, "*_Abbruch_*"))
@@ -280,7 +282,8 @@ Public Class ReportFormTests
                 Feld(Of Button)(Formular, "btnGutachtenErstellen").PerformClick()
             End Using
             Assert.True(File.Exists(Path.Combine(Parameter.PfadGespeicherteDialogeingaben, $"{Now:yyyyMMdd}_Abbruch_Erika.xml")))
-            Assert.Single(Directory.GetFiles(Parameter.PfadGespeicherteRohgutachten, "*_Abbruch_Erika.docx"))
+            Dim Gutachten = File.ReadAllText(Directory.GetFiles(Parameter.PfadGespeicherteRohgutachten, "*_Abbruch_Erika.docx").Single)
+            Assert.Contains("Frau Abbruch hat einen Leistungstest absolviert; die Ergebnisse liegen im Normbereich.", Gutachten)
         End Using
     End Sub
 
@@ -391,10 +394,10 @@ Public Class ReportFormTests
         Ausloesen(Liste, "MouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
     End Sub
 
-    ''' <summary>Alles, was die Vorprüfung für die Vorlagen verlangt.</summary>
-    Private Shared Sub FuellePflichtfelder(Formular As Form, Nachname As String)
+    ''' <summary>Alles, was die Vorprüfung für die Vorlagen verlangt; ohne Anrede bleibt die Anrede ungewählt.</summary>
+    Private Shared Sub FuellePflichtfelder(Formular As Form, Nachname As String, Optional Anrede As String = "Frau")
         Feld(Of ComboBox)(Formular, "comVorlage").SelectedIndex = 0
-        Waehle(Formular, "comAnrede", "Frau")
+        If Anrede IsNot Nothing Then Waehle(Formular, "comAnrede", Anrede)
         Waehle(Formular, "comInhaberBewerber", "Bewerber")
         For Each Eingabe In {"txtNachname=" & Nachname, "txtVorname=Erika", "txtGeburtsdatum=1.2.1960", "txtStrasse=Weg 1", "txtPLZ=12345", "txtOrt=Nordstadt", "txtKlientenNummer=K-7"}
             Tippe(Formular, Eingabe.Split("="c)(0), Eingabe.Split("="c)(1))
