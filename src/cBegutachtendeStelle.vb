@@ -76,6 +76,7 @@ Public Class cBegutachtendeStelle
     Public Sub SetzeStatus(PiStatus As String)
         ' Valid states are "neu", "bearbeiten", "neue_auswahl" and "initial". These act on the
         ' default instance of frmBegutachtendeStelle.
+        QuellpfadDatei = ""
         Select Case PiStatus
             Case "neu"
                 frmBegutachtendeStelle.grpDetails.Visible = True

@@ -95,6 +95,8 @@ Public Class cDiagnose
     ''' </summary>
     Public Sub SetzeStatus(PiStatus As String)
 
+        QuellpfadDiagnoseDatei = ""
+        QuellpfadChecklisteDatei = ""
         Select Case PiStatus
             Case "neu"
                 frmDiagnose.grpDetails.Visible = True
@@ -190,9 +192,9 @@ Public Class cDiagnose
     End Sub
 
     ''' <summary>
-    ''' Inserts or updates a diagnosis and returns the stored entity. Only the name, search terms
-    ''' and the two file names are written; group assignments and files are handled by other
-    ''' methods.
+    ''' Inserts or updates a diagnosis and returns the stored entity, or Nothing when the ID to
+    ''' update is not found. Only the name, search terms and the two file names are written; group
+    ''' assignments and files are handled by other methods.
     ''' </summary>
     Public Function EintragSpeichern(PiEintrag As ValdaRex_statisch.ModelsBenutzer.Diagnose) As ValdaRex_statisch.ModelsBenutzer.Diagnose
 
@@ -215,9 +217,7 @@ Public Class cDiagnose
                     Return MyData(0)
                 Else
                     Log.Loggen($"Die Diagnose mit der ID {PiEintrag.DiagnoseId} konnte NICHT gefunden werden.", , "Fehler")
-                    ' When no row has this ID, nothing is saved and PiEintrag comes back
-                    ' unchanged, so the return value looks the same as on success.
-                    Return PiEintrag
+                    Return Nothing
                 End If
             Else
                 'Neuer Eintrag

@@ -41,7 +41,7 @@ Public Class cTextmarke
             Dim results As New List(Of cWordDokument)
 
             'Alle WordTextmarken holen
-            Dim WordTextmarken = db.Textmarkeinhalts.ToList
+            Dim WordTextmarken = db.Textmarkeinhalts.Include(Function(tmi) tmi.Textmarke).ToList
             If WordTextmarken.Count = 0 Then
                 MeinLog.Loggen("Die Textmarkeninhalte konnten NICHT aus der Datenbank ermittelt werden.", Nothing, "Fehler")
                 Return Nothing

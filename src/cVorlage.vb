@@ -120,6 +120,7 @@ Public Class cVorlage
     ''' shows a message box and leaves the form unchanged.
     ''' </summary>
     Public Sub SetzeStatus(ByVal PiStatus As String)
+        QuellpfadDatei = ""
         Select Case PiStatus
             Case "neu" 'Vorbereiten eines neuen Eintrags. Alle Details-Felder werden gelöscht und die Auswahl der Gutachtenart wird ermöglicht
                 frmVorlagen.grpDetails.Visible = True

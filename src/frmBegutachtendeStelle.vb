@@ -111,9 +111,8 @@ Public Class frmBegutachtendeStelle
 
         Dim pl_Gespeichert As Boolean = MeineBegutachtendeStelle.EintragSpeichern(pl_Begutachtendestelle)
 
-        ' The copy runs even if saving the entry failed. Both must succeed for the success
-        ' message.
-        Dim pl_BenutzerDateiKopiert As Boolean = MeineBegutachtendeStelle.VorlagenDateiKopieren(txtDateiname.Text)
+        ' The copy runs only if the entry was saved. Both must succeed for the success message.
+        Dim pl_BenutzerDateiKopiert As Boolean = pl_Gespeichert AndAlso MeineBegutachtendeStelle.VorlagenDateiKopieren(txtDateiname.Text)
 
         If pl_Gespeichert And pl_BenutzerDateiKopiert Then
             MsgBox("Das Speichern der Änderungen war erfolgreich.", MsgBoxStyle.Information Or MsgBoxStyle.OkOnly, "Erfolg")

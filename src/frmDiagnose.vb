@@ -143,10 +143,10 @@ Public Class frmDiagnose
         MeinEintrag = MeineDiagnose.EintragSpeichern(MeinEintrag)
 
         ' Änderungen in der Zuordnungstabelle Diagnose-Diagnosegruppe sichern
-        MeineDiagnose.PruefeUndSetzeDiagnoseGruppenZuordnungen(MeinEintrag, clbDiagnoseGruppe)
+        If Not IsNothing(MeinEintrag) Then MeineDiagnose.PruefeUndSetzeDiagnoseGruppenZuordnungen(MeinEintrag, clbDiagnoseGruppe)
 
         ' Kopieren aller relevanten Vorlagendateien in den Netzwerkpfad und auf den lokalen Benutzerpfad
-        Dim VorlagenDateien As Boolean = MeineDiagnose.VorlagenDateienKopieren()
+        Dim VorlagenDateien As Boolean = Not IsNothing(MeinEintrag) AndAlso MeineDiagnose.VorlagenDateienKopieren()
         ' War das Schreiben der Diagnoseeinträge in die Datenbank erfolgreich, gib eine entsprechende Meldung aus
         If Not IsNothing(MeinEintrag) And VorlagenDateien Then
             MsgBox("Das Speichern der Änderungen war erfolgreich.", MsgBoxStyle.Information, "Erfolg")

@@ -143,11 +143,9 @@ Public Class frmGutachtenveranlasser
             Using contextBenutzer As New ModelsBenutzer.ZalleVanBenutzerContext
                 ' ToList runs the query before the context is disposed.
                 liGutachtenveranlasserfragestellung = contextBenutzer.Gutachtenveranlasserfragestellungs.Where(Function(g) g.GutachtenveranlasserId = PiGutachtenveranlasserId).ToList
-                ' The tabs were already cleared, so a body without stored questions shows no tabs
-                ' at all.
+                ' A body without stored questions gets the sample question on every tab.
                 If liGutachtenveranlasserfragestellung.Count = 0 Then
                     MsgBox("Keine Fragestellung gefunden für den Gutachtenveranlasser " & PiGutachtenveranlasser.GutachtenveranlasserBezeichnung, MsgBoxStyle.Critical, "Fehler")
-                    Return
                 End If
             End Using
         End If

@@ -42,6 +42,7 @@ Public Class frmVorlagen
         ' Clearing the selection keeps VorlageId at 0 on the next save, so that save is treated as
         ' an insert and gets the duplicate name check.
         comVorlage.SelectedIndex = -1
+        MeineVorlage.BefuelleComboboxGutachtenart(comGutachtenart)
         comGutachtenart.SelectedIndex = -1
         MeineVorlage.SetzeStatus("neu")
     End Sub
@@ -107,10 +108,10 @@ Public Class frmVorlagen
             End If
         End If
 
-        ' The entry is written before the file is copied. A failed copy leaves the saved entry in
-        ' place and only reports an error.
+        ' The entry is written before the file is copied, and the copy runs only if the entry was
+        ' saved. A failed copy leaves the saved entry in place and only reports an error.
         Dim EintragGespeichert As Boolean = MeineVorlage.EintragSpeichern(OVorlage)
-        Dim DateiKopiert As Boolean = MeineVorlage.VorlagenDateiKopieren(txtDateiname.Text)
+        Dim DateiKopiert As Boolean = EintragGespeichert AndAlso MeineVorlage.VorlagenDateiKopieren(txtDateiname.Text)
 
         If EintragGespeichert And DateiKopiert Then
             ' Alles ok, Rückmeldung geben
