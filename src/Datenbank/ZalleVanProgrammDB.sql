@@ -145,9 +145,9 @@ INSERT INTO textmarke(textmarke_name, textmarke_handler, textmarke_prio, formula
 SELECT v.column1, v.column2, v.column3, formularfeld_id FROM formularfeld JOIN (VALUES
 ('#leistungstest#','Inhalt',1,'cbxLeistungstest'),('#anrede#','Inhalt',2,'comAnrede'),('#inhaberbewerber#','Inhalt',2,'comInhaberBewerber'),
 ('#vorname#','Wert',2,'txtVorname'),('#nachname#','Wert',2,'txtNachname'),('#geburtsdatum#','Wert',2,'txtGeburtsdatum'),
-('#strasse#','Wert',2,'txtStrasse'),('#plz#','Wert',2,'txtPLZ'),('#ort#','Wert',2,'txtOrt'),('#klientennummer#','Wert',2,'txtKlientenNummer'),
-('#gutachterliche_fragestellung#','Wert',3,'txtGutachterlicheFragestellung')) v
+('#strasse#','Wert',2,'txtStrasse'),('#plz#','Wert',2,'txtPLZ'),('#ort#','Wert',2,'txtOrt'),('#klientennummer#','Wert',2,'txtKlientenNummer')) v
 ON v.column4 = formularfeld_name ORDER BY v.column3, v.column1;
+INSERT INTO textmarke(textmarke_name, textmarke_handler, textmarke_prio) VALUES ('#gutachterliche_fragestellung#','Wert',3);
 INSERT INTO textmarkeinhalt(textmarke_id, formularfeldwert_id, textmarkeinhalt_text, textmarkeinhalt_dateipfad)
 SELECT t.textmarke_id, w.formularfeldwert_id, CASE w.formularfeldwert_wert WHEN 'False' THEN 'Ein Leistungstest wurde nicht durchgeführt.' WHEN 'True' THEN NULL ELSE w.formularfeldwert_wert END,
 CASE w.formularfeldwert_wert WHEN 'True' THEN 'Leistungstest.docx' END
