@@ -5,6 +5,8 @@ Public Class cLoggen
     ' Definition eines Delegates (Funktionszeiger) und eines Events.
     Public Delegate Sub AktualisiereStatusfensterEventHandler(piNachricht As String, piUeberschrift As String)
     Public Event AktualisiereStatusfenster As AktualisiereStatusfensterEventHandler
+    ' One instance for the whole run, so every entry of this program start carries the same SessionId.
+    Private Shared Sitzung As New cProgrammParameter
 
     ''' <summary>
     ''' SchreibeInLogdatei schreibt den übergebenen Text (LogText) in die Logdatei (txt-Datei) unter Anfügung
@@ -106,6 +108,12 @@ Public Class cLoggen
             ' A failure to write the log file is swallowed so that the status display and the
             ' error box below still run.
             SchreibeInLogdatei(LogText, ZuVerwendenderProzedurName, PiMeldungsart)
+            ' The same entry goes to logtabelle, which the log window, its export and the upload read.
+            Using Context As New ZalleVanProgrammContext
+                Context.Logtabelles.Add(New Logtabelle With {.LogtabelleDatumuhrzeit = Date.Now.ToString, .LogtabelleSessionid = Sitzung.SessionId,
+                                        .LogtabelleMeldungsart = PiMeldungsart, .LogtabelleProzedur = ZuVerwendenderProzedurName, .LogtabelleMeldungstext = LogText})
+                Context.SaveChanges()
+            End Using
         Catch ex As Exception
 
         End Try
@@ -296,7 +304,7 @@ Public Class cLoggen
             Dim response = MsgBox(message, buttons, caption)
 
             If response = MsgBoxResult.Yes Then
-                Process.Start("explorer.exe", ParameterClass.PfadLogateien)
+                Process.Start("explorer.exe", ParameterClass.PfadLogateien.Replace("\", IO.Path.DirectorySeparatorChar))
             End If
 
         End If
