@@ -328,6 +328,8 @@ Public Class cTools
             proc.StartInfo.FileName = PiDatei
             ' Shell execute opens the file with the program associated with it.
             proc.StartInfo.UseShellExecute = True
+            ' Mono's shell execute does not pass documents on to the desktop's opener: outside Windows ask xdg-open.
+            If Environment.OSVersion.Platform <> PlatformID.Win32NT Then proc.StartInfo.Arguments = """" & PiDatei.Replace("\", IO.Path.DirectorySeparatorChar) & """" : proc.StartInfo.FileName = "xdg-open"
             proc.StartInfo.RedirectStandardOutput = False
 
             'Starte das Programm

@@ -169,7 +169,7 @@ Public Class mdiHaupt
         'Feststellen, ob ein Kinderform offen ist
         MeinLogger.Loggen("Das X in der Fensterleiste des mdiHaupt wurde gedrückt.")
         MeinLogger.Loggen("Es wird das offene Kinderform ermittelt.")
-        Dialogfenster = MeineTools.ErmittleKinderForm(Me, 1)
+        Dialogfenster = ErmittleOffeneForm(Me)
         If Not IsNothing(Dialogfenster) Then
             'Ein Kinderform wurde gefunden. Nach Rückfrage wird es geschlossen.
             e.Cancel = True
@@ -389,23 +389,23 @@ Public Class mdiHaupt
     '###############################################################################################################
     'EventHandler Öffnen des Explorers in den Konfigurationsordnern
     Private Sub BegutachtendeStellenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles BegutachtendeStellenToolStripMenuItem.Click
-        Process.Start("explorer.exe", ProgrammParameter.PfadBegutachtendeStellen)
+        Process.Start("explorer.exe", ProgrammParameter.PfadBegutachtendeStellen.Replace("\", IO.Path.DirectorySeparatorChar))
     End Sub
 
     Private Sub ExporteToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ExporteToolStripMenuItem.Click
-        Process.Start("explorer.exe", ProgrammParameter.PfadGespeicherteRohgutachten)
+        Process.Start("explorer.exe", ProgrammParameter.PfadGespeicherteRohgutachten.Replace("\", IO.Path.DirectorySeparatorChar))
     End Sub
 
     Private Sub QuellenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles QuellenToolStripMenuItem.Click
-        Process.Start("explorer.exe", ProgrammParameter.PfadQuellen)
+        Process.Start("explorer.exe", ProgrammParameter.PfadQuellen.Replace("\", IO.Path.DirectorySeparatorChar))
     End Sub
 
     Private Sub GutachtenvorlagenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GutachtenvorlagenToolStripMenuItem.Click
-        Process.Start("explorer.exe", ProgrammParameter.PfadGutachtenvorlagen)
+        Process.Start("explorer.exe", ProgrammParameter.PfadGutachtenvorlagen.Replace("\", IO.Path.DirectorySeparatorChar))
     End Sub
 
     Private Sub DiagnosenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DiagnosenToolStripMenuItem.Click
-        Process.Start("explorer.exe", ProgrammParameter.PfadDiagnosen)
+        Process.Start("explorer.exe", ProgrammParameter.PfadDiagnosen.Replace("\", IO.Path.DirectorySeparatorChar))
     End Sub
 
     '*************************************************************************************************************
@@ -562,8 +562,7 @@ Public Class mdiHaupt
     Private Sub HandbuchÖffnenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles HandbuchÖffnenToolStripMenuItem.Click
         Dim MeineTools As New cTools
         Dim ProgrammParameter As New cProgrammParameter
-        ' PfadHandbuch is expected without a trailing separator, because one is added here.
-        MeineTools.OeffneDateiMitStandardprogramm(ProgrammParameter.PfadHandbuch & "\ZalleVan_Handbuch.pdf")
+        MeineTools.OeffneDateiMitStandardprogramm(ProgrammParameter.PfadHandbuch & "ZalleVan_Handbuch.pdf")
     End Sub
 
     Private Sub ProgrammeinstellungenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles ProgrammeinstellungenToolStripMenuItem.Click
@@ -662,7 +661,7 @@ Public Class mdiHaupt
     End Sub
 
     Private Sub GespeicherteDialogeingabenToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles GespeicherteDialogeingabenToolStripMenuItem.Click
-        Process.Start("explorer.exe", ProgrammParameter.PfadGespeicherteDialogeingaben)
+        Process.Start("explorer.exe", ProgrammParameter.PfadGespeicherteDialogeingaben.Replace("\", IO.Path.DirectorySeparatorChar))
     End Sub
 
     Private Sub InkonsistenzpruefungToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InkonsistenzpruefungToolStripMenuItem.Click
