@@ -127,7 +127,7 @@ Public Class cAppConfig
 
     ''' <summary>
     ''' Only changes keys that already exist; a key not found in any AppSettingsSection is not
-    ''' added.
+    ''' added and gives -1.
     ''' </summary>
     Sub SetzeSchluesselWert(ByVal piSchluesselName As String, ByVal piSchluesselWert As String, ByRef poFehler As cFehler)
         Try
@@ -154,6 +154,8 @@ Public Class cAppConfig
                     End If
                 End If
             Next
+            poFehler.Fehlercode = -1
+            poFehler.Fehlermeldung = String.Format("Schlüssel {0} wurde nicht in der app.config gefunden.", piSchluesselName)
 
         Catch ex As Exception
             poFehler.Fehlercode = -2

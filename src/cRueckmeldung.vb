@@ -16,8 +16,8 @@ Public Class cRueckmeldung
     Private Property stcRueckmeldungsDatensatz As sRueckmeldungsDatensatz()
 
     ''' <summary>
-    ''' Expects "Name=Wert". The array grows before the split, so a part without "=" leaves an entry
-    ''' with no name and no value, and the error is only shown. With "a=b=c" only "b" is stored.
+    ''' Expects "Name=Wert". A part without "=", such as the "Fehler;..." replies cLizenz builds, becomes a
+    ''' name with an empty value. With "a=b=c" only "b" is stored.
     ''' </summary>
     Public Sub AddRueckmeldungsDatensatz(PiString As String)
 
@@ -33,7 +33,7 @@ Public Class cRueckmeldung
 
             Dim astrTeilString() As String
 
-            astrTeilString = Split(PiString, "=")
+            astrTeilString = Split(PiString & "=", "=")
 
             stcRueckmeldungsDatensatz(intAnzahlElemente).Name = astrTeilString(0)
             stcRueckmeldungsDatensatz(intAnzahlElemente).Wert = astrTeilString(1)

@@ -17,6 +17,7 @@ Public Class frmGutachterdaten
 
         ' Both choices are added before the stored value is applied. The default drop-down style
         ' also lets Text show a value outside the list.
+        comGeschlecht.Items.Clear()
         comGeschlecht.Items.Add("männlich")
         comGeschlecht.Items.Add("weiblich")
         MeineAppConfig.LiesSchluesselWert_alt("GutachterGeschlecht", Wert, MeinFehler, "MeineEinstellungen")
