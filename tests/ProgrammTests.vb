@@ -90,9 +90,7 @@ Public Class ProgrammTests
         Konfig.LiesSchluesselWert("LogdateiPHPSkriptAdresse", Adresse, New cFehler)
         Dim Lokal = New cProgrammParameter().PfadLogateien & $"{Guid.NewGuid:N}_logdatei_db.txt", Vorher As Long
         File.WriteAllText(Lokal, "Inhalt")
-        Using Db As New Models.ZalleVanProgrammContext
-            Vorher = Db.Logtabelles.Max(Function(l) l.LogtabelleId)
-        End Using
+        Vorher = LetzteLogId()
         Try
             Konfig.SetzeSchluesselWert("LogdateiPHPSkriptAdresse", "http://127.0.0.1:1/empfange_logdatei.php", New cFehler)
             Using Meldung As New Meldungen, Fenster As New frmLog
@@ -113,7 +111,7 @@ Public Class ProgrammTests
     <Fact>
     Public Sub Info_zeigt_Hardware_ID_und_Lizenzdaten_kopiert_die_ID_und_das_Logo_schaltet_den_DebugModus()
         Dim Hardware As New cHardware, Parameter As New cProgrammParameter, Haupt = My.MyProject.Forms.mdiHaupt
-        Dim Werte As New List(Of String), Modus As New List(Of Boolean)
+        Dim Werte As New List(Of String), Modus As New List(Of Boolean), Id As String = Nothing
         Try
             Using Meldung As New Meldungen, Helfer As New Dialoghelfer(Of frmInfoDialog)(Sub(Dialog)
                     Werte.AddRange({Dialog.lblHardwareId.Text, Dialog.lblProgrammVersion.Text, Dialog.lblDokumentenVersion.Text, Dialog.lblLizenzGueltigkeit.Text,
@@ -132,13 +130,13 @@ Public Class ProgrammTests
                     Dialog.btnSchliessen.PerformClick()
                 End Sub)
                 Haupt.InfoToolStripMenuItem.PerformClick()
+                Id = Hardware.GeneriereSHA256Hash(Hardware.HoleMainboardId() & Hardware.HoleProzessorId())
                 Assert.Equal({True, True}, {Meldung.Texte(0).Contains("Debug-Modus ausgeschaltet."), Meldung.Texte(1).Contains("Debug-Modus eingeschaltet.")})
             End Using
         Finally
             Strg(False)
             cProgrammParameter.DebugModus = True
         End Try
-        Dim Id = Hardware.GeneriereSHA256Hash(Hardware.HoleMainboardId() & Hardware.HoleProzessorId())
         Assert.NotEqual(Hardware.GeneriereSHA256Hash("00"), Id)
         Assert.Equal({Id, Parameter.SoftwareVersion, "1", " -  (noch  Tage übrig)", "", "", Testumgebung.Ordner(), Id}, Werte)
         Assert.Equal({True, False, True}, Modus)
@@ -247,10 +245,7 @@ Public Class ProgrammTests
 
     <Fact>
     Public Sub Beenden_fragt_zuerst_und_das_X_schliesst_erst_das_Gutachtenformular()
-        Dim Haupt = My.MyProject.Forms.mdiHaupt, Vorher As Long
-        Using Db As New Models.ZalleVanProgrammContext
-            Vorher = Db.Logtabelles.Max(Function(l) l.LogtabelleId)
-        End Using
+        Dim Haupt = My.MyProject.Forms.mdiHaupt, Vorher = LetzteLogId()
         Try
             Using Meldung As New Meldungen With {.Antwort = DialogResult.No}
                 Haupt.Show()
@@ -304,11 +299,18 @@ Public Class ProgrammTests
                 Assert.Equal(DialogResult.OK, frm.ShowDialog)
                 Assert.Equal("erika.muster@example.de", frm.txtEmailAdresse.Text)
             End Using
-            Assert.Single(Meldung.Texte, Function(t) t.Contains("Wollen Sie den Registrierungsdialog wirklich verlassen?"))
+            Assert.Equal(New cHardware().ErmittleHardwareId, Id)
+            Assert.Single(Meldung.Texte)
+            Assert.Contains("Wollen Sie den Registrierungsdialog wirklich verlassen?", Meldung.Texte(0))
         End Using
         Assert.Equal({False, False, False, False, True}, Zustaende)
-        Assert.Equal(New cHardware().ErmittleHardwareId, Id)
     End Sub
+
+    Private Shared Function LetzteLogId() As Long
+        Using Db As New Models.ZalleVanProgrammContext
+            Return Db.Logtabelles.OrderByDescending(Function(l) l.LogtabelleId).Select(Function(l) l.LogtabelleId).FirstOrDefault
+        End Using
+    End Function
 
     Private Shared Function Wert(Schluessel As String) As String
         Dim Ergebnis As String = Nothing
@@ -348,13 +350,15 @@ Public Class ProgrammTests
 End Class
 
 ''' <summary>
-''' Führt eine Aktion auf dem nächsten modal geöffneten Dialog des Typs T aus (die Aktion schließt ihn).
+''' Führt eine Aktion auf dem nächsten modal geöffneten Dialog des Typs T aus, sobald kein Meldungsfenster mehr offen ist
+''' (die Aktion schließt ihn; wirft sie, schließt der Helfer ihn und gibt den Fehler beim Dispose weiter).
 ''' </summary>
 Public Class Dialoghelfer(Of T As Form)
     Implements IDisposable
 
     Private WithEvents Uhr As New Timer With {.Interval = 150, .Enabled = True}
     Private ReadOnly Aktion As Action(Of T)
+    Private Fehler As Exception
 
     Public Sub New(PiAktion As Action(Of T))
         Aktion = PiAktion
@@ -362,12 +366,18 @@ Public Class Dialoghelfer(Of T As Form)
 
     Private Sub Uhr_Tick(sender As Object, e As EventArgs) Handles Uhr.Tick
         Dim Dialog = Application.OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal)
-        If Dialog Is Nothing Then Return
+        If Dialog Is Nothing OrElse Application.OpenForms.Cast(Of Form).Any(Function(f) f.Visible AndAlso f.GetType.Name = "MessageBoxForm") Then Return
         Uhr.Enabled = False
-        Aktion(Dialog)
+        Try
+            Aktion(Dialog)
+        Catch ex As Exception
+            Fehler = ex
+            Dialog.Close()
+        End Try
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Uhr.Dispose()
+        If Fehler IsNot Nothing Then Throw New InvalidOperationException($"Die Aktion im Dialog {GetType(T).Name} schlug fehl.", Fehler)
     End Sub
 End Class
