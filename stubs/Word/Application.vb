@@ -1,5 +1,4 @@
 ' Plain stand-in for Microsoft Word's interop assembly (no Word here): a document is a UTF-8 text file, templates are text files named .docx.
-Imports System.Collections
 Imports System.Collections.Generic
 Imports System.IO
 Imports System.Runtime.InteropServices
@@ -34,13 +33,6 @@ Namespace Microsoft.Office.Interop.Word
             End Get
         End Property
 
-        Public ReadOnly Property ActiveDocument As Document
-            Get
-                If Documents.Count = 0 Then Throw New InvalidOperationException("Es ist kein Dokument geöffnet.")
-                Return Documents(Documents.Count)
-            End Get
-        End Property
-
         ''' <summary>
         ''' Without SaveChanges nothing is saved (Word would ask).
         ''' </summary>
@@ -54,7 +46,6 @@ Namespace Microsoft.Office.Interop.Word
     End Class
 
     Public Class Documents
-        Implements IEnumerable
 
         Private ReadOnly _Anwendung As Application
         Friend ReadOnly Liste As New List(Of Document)
@@ -104,10 +95,6 @@ Namespace Microsoft.Office.Interop.Word
             Return _Dokument
         End Function
 
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return Liste.GetEnumerator()
-        End Function
-
     End Class
 
     Public Class Document
@@ -126,7 +113,6 @@ Namespace Microsoft.Office.Interop.Word
             _FullName = PiPfad
             Inhalt = PiInhalt
             _ReadOnly = PiReadOnly
-            Saved = True
         End Sub
 
         Friend Shared Function LiesDatei(PiPfad As String) As String
@@ -166,7 +152,6 @@ Namespace Microsoft.Office.Interop.Word
             End Get
         End Property
 
-        Public Property Saved As Boolean
 
         ''' <summary>
         ''' The main text story, from 0 to the end of the text.
@@ -199,7 +184,6 @@ Namespace Microsoft.Office.Interop.Word
             If _FullName Is Nothing Then Throw New InvalidOperationException("Das Dokument hat noch keinen Dateinamen; bitte SaveAs2 verwenden.")
             If _ReadOnly Then Throw New IOException($"Das Dokument {_FullName} ist schreibgeschützt geöffnet.")
             File.WriteAllText(_FullName, Inhalt, New UTF8Encoding(False))
-            Saved = True
         End Sub
 
         ''' <summary>

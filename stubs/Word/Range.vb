@@ -10,12 +10,6 @@ Namespace Microsoft.Office.Interop.Word
         wdFindAsk = 2
     End Enum
 
-    Public Enum WdReplace
-        wdReplaceNone = 0
-        wdReplaceOne = 1
-        wdReplaceAll = 2
-    End Enum
-
     Public Enum WdCollapseDirection
         wdCollapseEnd = 0
         wdCollapseStart = 1
@@ -84,7 +78,7 @@ Namespace Microsoft.Office.Interop.Word
             End Set
         End Property
 
-        Public Sub SetRange(Start As Integer, [End] As Integer)
+        Friend Sub SetRange(Start As Integer, [End] As Integer)
             Dim _Laenge As Integer = Document.Inhalt.Length
             _Start = Math.Max(0, Math.Min(Start, _Laenge))
             _Ende = Math.Max(_Start, Math.Min([End], _Laenge))
@@ -100,7 +94,6 @@ Namespace Microsoft.Office.Interop.Word
             Set(value As String)
                 If value Is Nothing Then value = ""
                 Document.Inhalt = Document.Inhalt.Substring(0, _Start) & value & Document.Inhalt.Substring(_Ende)
-                Document.Saved = False
                 _Ende = _Start + value.Length
             End Set
         End Property
@@ -133,13 +126,6 @@ Namespace Microsoft.Office.Interop.Word
 
         Public Sub InsertAfter(Text As String)
             Document.Inhalt = Document.Inhalt.Insert(_Ende, If(Text, ""))
-            Document.Saved = False
-            _Ende += If(Text, "").Length
-        End Sub
-
-        Public Sub InsertBefore(Text As String)
-            Document.Inhalt = Document.Inhalt.Insert(_Start, If(Text, ""))
-            Document.Saved = False
             _Ende += If(Text, "").Length
         End Sub
 
@@ -155,13 +141,6 @@ Namespace Microsoft.Office.Interop.Word
             Text = File.ReadAllText(FileName, Encoding.UTF8)
         End Sub
 
-    End Class
-
-    Public Class Replacement
-        Public Property Text As String = ""
-
-        Public Sub ClearFormatting()
-        End Sub
     End Class
 
     ''' <summary>
@@ -182,26 +161,14 @@ Namespace Microsoft.Office.Interop.Word
         Public Property Forward As Boolean = True
         Public Property Wrap As WdFindWrap = WdFindWrap.wdFindStop
         Public Property MatchCase As Boolean
-        Public Property MatchWholeWord As Boolean
-        Public Property MatchWildcards As Boolean
         Public Property Format As Boolean
         Public ReadOnly Property Found As Boolean
-        Public ReadOnly Property Replacement As New Replacement
 
         Public Sub ClearFormatting()
             Format = False
         End Sub
 
-        Public Function Execute(Optional FindText As Object = Nothing, Optional MatchCase As Object = Nothing, Optional MatchWholeWord As Object = Nothing,
-                                Optional MatchWildcards As Object = Nothing, Optional MatchSoundsLike As Object = Nothing, Optional MatchAllWordForms As Object = Nothing,
-                                Optional Forward As Object = Nothing, Optional Wrap As Object = Nothing, Optional Format As Object = Nothing,
-                                Optional ReplaceWith As Object = Nothing, Optional Replace As Object = Nothing) As Boolean
-            If FindText IsNot Nothing Then Text = CStr(FindText)
-            If MatchCase IsNot Nothing Then Me.MatchCase = CBool(MatchCase)
-            If Forward IsNot Nothing Then Me.Forward = CBool(Forward)
-            If Wrap IsNot Nothing Then Me.Wrap = CType(Convert.ToInt32(Wrap), WdFindWrap)
-            If ReplaceWith IsNot Nothing Then Replacement.Text = CStr(ReplaceWith)
-            Dim _Ersetzen As WdReplace = If(Replace Is Nothing, WdReplace.wdReplaceNone, CType(Convert.ToInt32(Replace), WdReplace))
+        Public Function Execute() As Boolean
 
             Dim _Vergleich As StringComparison = If(Me.MatchCase, StringComparison.Ordinal, StringComparison.OrdinalIgnoreCase)
             Dim _Dokument As Document = _Bereich.Document
@@ -227,20 +194,6 @@ Namespace Microsoft.Office.Interop.Word
 
             _Bereich.SetRange(_Treffer, _Treffer + Text.Length)
             _Fortsetzen = True
-
-            Select Case _Ersetzen
-                Case WdReplace.wdReplaceOne
-                    _Bereich.Text = Replacement.Text
-                Case WdReplace.wdReplaceAll
-                    Dim _Ende As Integer = _Bis
-                    Do
-                        _Bereich.Text = Replacement.Text
-                        _Ende += Replacement.Text.Length - Text.Length
-                        _Treffer = Suche(_Bereich.End, _Ende, _Vergleich)
-                        If _Treffer >= 0 Then _Bereich.SetRange(_Treffer, _Treffer + Text.Length)
-                    Loop While _Treffer >= 0
-            End Select
-
             Return True
         End Function
 
