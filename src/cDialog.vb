@@ -104,7 +104,7 @@ Public Class cDialog
             'Prüfen ob EIN aktuellerDialoginhalt zum FormularfeldId existiert
             Dim anzahl = (From adi In dbProgramm.aktuellerdialoginhalts Where adi.FormularfeldId = PiFormularfeld.FormularfeldId).ToArray
             ' A row is created only when none exists yet, so a value saved earlier is not
-            ' overwritten when the dialog is filled again.
+            ' overwritten when a single field is filled again. A whole form starts from an emptied table.
             If anzahl.Count = 0 Then
                 Dim neuerDialoginhalt As New Models.Aktuellerdialoginhalt
                 With neuerDialoginhalt

@@ -51,9 +51,11 @@ Public Class cTools
 
     ''' <summary>
     ''' Findet die Gutachtenart des Formulars über den Formularnamen, liest ihre Formularfelder mit ihren
-    ''' Werten und setzt jedes vorhandene Control des Formulars. PiName "" steht für alle Felder.
+    ''' Werten und setzt jedes vorhandene Control des Formulars. PiName "" steht für alle Felder: dann beginnt das
+    ''' Formular mit geleertem aktuellerdialoginhalt, damit das Gutachten nur enthält, was das Formular zeigt.
     ''' </summary>
     Public Sub FormularfelderEinlesenUndSetzenAusDB(PiForm As Form, PiName As String)
+        If PiName = "" Then TabellenAufraeumen()
         Using db As New Models.ZalleVanProgrammContext
             Dim FeldIds = (From ga In db.Gutachtenenarts
                            Join fzg In db.Formularfeldzugutachtearts On fzg.GutachtenartId Equals ga.GutachtenartId
@@ -272,7 +274,13 @@ Public Class cTools
         meinLog.Loggen("Start BeendeProzess")
 
         For Each Prozess As Process In Process.GetProcesses()
-            If Prozess.ProcessName = PiProzessName And Prozess.Id <> Process.GetCurrentProcess.Id Then
+            ' Der Name wird erst hier gelesen: ein inzwischen beendeter Prozess wirft und ist nicht der zu beendende.
+            Dim Prozessname As String = ""
+            Try
+                Prozessname = Prozess.ProcessName
+            Catch ex As InvalidOperationException
+            End Try
+            If Prozessname = PiProzessName And Prozess.Id <> Process.GetCurrentProcess.Id Then
                 meinLog.Loggen("Prozess " & Prozess.ProcessName & " stimmt überein mit zu beendendem Prozess " & PiProzessName)
 
                 ' When the flag is set, only processes without a main window title are ended.

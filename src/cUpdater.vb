@@ -123,6 +123,8 @@ Public Class cUpdater
         DatenbankUpdateDurchfuehren(MeinFehler)
         If MeinFehler.Fehlercode <> 0 Then
             poFehler = MeinFehler
+            ' Das fehlgeschlagene update.sql und der Download bleiben nicht liegen, sonst scheitert jedes spätere Update daran.
+            Aufraeumen(New cFehler)
             Return
         End If
 

@@ -71,7 +71,6 @@ Partial Class frmStatus
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "ZalleVan"
-        Me.TopMost = True
         Me.ResumeLayout(False)
 
     End Sub

@@ -14,7 +14,6 @@ Public Class frmStatus
             pgbFortschritt.Visible = True
             pgbFortschritt.Value = Math.Min(piWert, 100)
         End If
-        Application.DoEvents()
     End Sub
 
 End Class

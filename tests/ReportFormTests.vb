@@ -102,6 +102,28 @@ Public Class ReportFormTests
     End Sub
 
     <Fact>
+    Public Sub Nach_Wechsel_der_Gutachtenart_erbt_der_zweite_Klient_nichts_vom_ersten()
+        Using Meldung As New Meldungen With {.Antwort = DialogResult.No}
+            Dim Erstes = UeberGutachtenart("§11")
+            FuellePflichtfelder(Erstes, "Erstklient")
+            Feld(Of Button)(Erstes, "btnGutachtenErstellen").PerformClick()
+            Assert.Single(Directory.GetFiles(Parameter.PfadGespeicherteRohgutachten, "*_Erstklient_Erika.docx"))
+
+            Dim Zweites = UeberGutachtenart("§13")
+            Feld(Of ComboBox)(Zweites, "comVorlage").SelectedIndex = 0
+            Waehle(Zweites, "comAnrede", "Herr")
+            For Each Eingabe In {"txtVorname=Max", "txtGeburtsdatum=3.4.1970", "txtStrasse=Gasse 2"}
+                Tippe(Zweites, Eingabe.Split("="c)(0), Eingabe.Split("="c)(1))
+            Next
+            Assert.DoesNotContain(Dialoginhalt(), Function(z) {"Erstklient", "Erika", "12345", "Nordstadt", "K-7"}.Any(Function(w) z.Contains(w)))
+            Feld(Of Button)(Zweites, "btnGutachtenErstellen").PerformClick()
+
+            Application.OpenForms.OfType(Of frmPruefungsergebnis).Single.Close()
+            Assert.Empty(Directory.GetFiles(Parameter.PfadGespeicherteRohgutachten, "*_Max.docx"))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Befunde_der_Vorpruefung_zeigt_das_Pruefungsergebnis_und_der_Export_schreibt_die_CSV()
         Using Meldung As New Meldungen With {.Antwort = DialogResult.No}
             Dim Haupt = Hauptfenster()

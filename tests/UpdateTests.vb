@@ -243,7 +243,7 @@ Public Class UpdateTests
 
     <Fact>
     Public Sub Dokumenteupdate_beim_Start_mit_fehlerhaftem_update_sql_meldet_den_Fehler_und_behaelt_die_Version()
-        EigeneBenutzerdaten()
+        Dim Daten = EigeneBenutzerdaten()
         LegeAufServer("Dokumente_2.zip", Zip({"Datenbank/update.sql", "INSERT INTO begutachtendestele(begutachtendestelle_bezeichnung) VALUES ('Tippfehler');"}))
         Call New cAppConfig().SetzeSchluesselWert("DokumenteUpdatepruefungBeiStart", "True", New cFehler)
         Dim Ergebnis As Boolean, Fehler As New cFehler
@@ -253,6 +253,9 @@ Public Class UpdateTests
             Assert.Contains("Das Dokumenten-Update auf Version 2 schlug fehl.", Meldung.Texte.Last)
         End Using
         Assert.Equal("1", Wert("DokumentenVersion"))
+        ' Aufgeräumt wie nach einem gelungenen Update, damit das nächste Update das fehlerhafte Skript nicht wiederholt.
+        Assert.False(File.Exists(Path.Combine(Daten, "Datenbank", "update.sql")))
+        Assert.Empty(Directory.GetFiles(Path.Combine(Daten, "Downloads")))
     End Sub
 
     ' Mail ----------------------------------------------------------------------------------------------------------------
