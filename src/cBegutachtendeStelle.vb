@@ -243,6 +243,8 @@ Public Class cBegutachtendeStelle
             Catch Ex As Exception
                 MsgBox("Datei kann nicht gelesen werden. Originale Fehlermeldung: " & Ex.Message, vbExclamation, "Fehler")
                 Return Nothing
+            Finally
+                If strStream IsNot Nothing Then strStream.Dispose()
             End Try
         End If
         ' A cancelled dialog also returns Nothing, without a message.
