@@ -302,6 +302,7 @@ Public Class cDialog
                 Dim Output As cTools.sDialogInhalt
                 Output.DialogfeldId = -1
                 Output.DialogfeldWertId = -1
+                Return Output
             End If
         End Using
 
@@ -512,7 +513,7 @@ Public Class cDialog
 
         For Each eintrag In PiFormularfeld.Formularfeldwerts
             If eintrag.FormularfeldwertIststandardwert = 1 Then
-                If Not PiFormularObjekt.Text = "" Then
+                If Not IsNothing(eintrag.FormularfeldwertWert) Then
                     PiFormularObjekt.Text = eintrag.FormularfeldwertWert.ToString
 
                 End If
