@@ -63,13 +63,15 @@ Public Class cEmailPerPHP
 
             'Antwort auslesen
             objLogger.Loggen("Antwort auslesen.")
-            Dim antwort = anfrage.GetResponse()
-            str = antwort.GetResponseStream()
-            Dim sr As New System.IO.StreamReader(str)
-            Dim quelle As String = sr.ReadToEnd()
-            sr.Close()
-            str.Close()
-            antwort.Close()
+            Using antwort = anfrage.GetResponse()
+                str = antwort.GetResponseStream()
+                Using sr As New System.IO.StreamReader(str)
+                    Dim quelle As String = sr.ReadToEnd()
+                    sr.Close()
+                    str.Close()
+                End Using
+                antwort.Close()
+            End Using
 
         Catch ex As Exception
             objLogger.Loggen($"Es trat ein Fehler auf. Fehlermeldung: {ex.Message}")
