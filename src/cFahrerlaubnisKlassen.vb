@@ -186,15 +186,19 @@ Public Class cFahrerlaubnisKlassen
                                          Where adi.FormularfeldName = strListbox).ToArray
 
 
-            ' Needs exactly one row with a non-empty value. Otherwise it returns "".
-            If arrAkuDiaInhFahrerlaubnis.Count <> 1 OrElse arrAkuDiaInhFahrerlaubnis(0).FormularfeldwertWert = "" Then
+            ' Needs exactly one row. Otherwise it returns "".
+            If arrAkuDiaInhFahrerlaubnis.Count <> 1 Then
                 Log.Loggen($"Es konnte kein oder kein eindeutiger Wert für {strListbox} ermittelt werden.", , "Fehler")
                 Return ""
             End If
 
             ' Drops the trailing comma before splitting: "3,7," becomes "3,7" and then {"3","7"}.
             ' Each part goes through CInt, so it must be numeric.
-            arrFahrerlaubnisKlassen = Microsoft.VisualBasic.Split(Microsoft.VisualBasic.Left(arrAkuDiaInhFahrerlaubnis(0).FormularfeldwertWert, Microsoft.VisualBasic.Len(arrAkuDiaInhFahrerlaubnis(0).FormularfeldwertWert) - 1), ",")
+            If arrAkuDiaInhFahrerlaubnis(0).FormularfeldwertWert = "" Then
+                arrFahrerlaubnisKlassen = New String() {}
+            Else
+                arrFahrerlaubnisKlassen = Microsoft.VisualBasic.Split(Microsoft.VisualBasic.Left(arrAkuDiaInhFahrerlaubnis(0).FormularfeldwertWert, Microsoft.VisualBasic.Len(arrAkuDiaInhFahrerlaubnis(0).FormularfeldwertWert) - 1), ",")
+            End If
 
             'Nun die Bezeichnungen der einzelnen Fahrerlaubnisklassen ermitteln
             For Each Fahrerlaubnisklasse In arrFahrerlaubnisKlassen
