@@ -471,15 +471,17 @@ Public Class cTools
             TextFarbe = Brushes.Black
             HintergrundFarbe = Brushes.LightGray
             RahmenFarbe = Pens.DarkBlue
-            Dim meinFontfett = New Font(piTabControl.Font, FontStyle.Bold)
-            e.Graphics.DrawString(piTabControl.TabPages(e.Index).Text, meinFontfett, TextFarbe, rectOuter, sf)
+            Using meinFontfett = New Font(piTabControl.Font, FontStyle.Bold)
+                e.Graphics.DrawString(piTabControl.TabPages(e.Index).Text, meinFontfett, TextFarbe, rectOuter, sf)
+            End Using
         Else
             e.Graphics.FillRectangle(Brushes.LightGray, tabRect)
             TextFarbe = Brushes.Black
             HintergrundFarbe = Brushes.Gray
             RahmenFarbe = Pens.Gray
-            Dim meinFontnormal = New Font(piTabControl.Font, FontStyle.Regular)
-            e.Graphics.DrawString(piTabControl.TabPages(e.Index).Text, meinFontnormal, TextFarbe, rectOuter, sf)
+            Using meinFontnormal = New Font(piTabControl.Font, FontStyle.Regular)
+                e.Graphics.DrawString(piTabControl.TabPages(e.Index).Text, meinFontnormal, TextFarbe, rectOuter, sf)
+            End Using
         End If
 
 
@@ -546,50 +548,51 @@ Public Class cTools
 
         Dim MeineFehler As New cFehler
         Dim MeinXML = New cXML
-        Dim meinoSaveFileDialog As New SaveFileDialog
+        Using meinoSaveFileDialog As New SaveFileDialog
 
-        Dim Nachname = CType(ErmittleControlMitNamen(piForm, "txtNachname"), TextBox).Text
-        If Nachname = "" Then Nachname = "Nachname"
+            Dim Nachname = CType(ErmittleControlMitNamen(piForm, "txtNachname"), TextBox).Text
+            If Nachname = "" Then Nachname = "Nachname"
 
-        Dim Vorname = CType(ErmittleControlMitNamen(piForm, "txtVorname"), TextBox).Text
-        If Vorname = "" Then Vorname = "Vorname"
+            Dim Vorname = CType(ErmittleControlMitNamen(piForm, "txtVorname"), TextBox).Text
+            If Vorname = "" Then Vorname = "Vorname"
 
-        meinoSaveFileDialog.Filter = "Dialogeingabe-Dateien (*.xml)|*.xml|Alle Dateien (*.*.)|*.*"
-        meinoSaveFileDialog.Title = "Dialogeingaben speichern"
-        'Vorschlag zum Start-Verzeichnis
-        meinoSaveFileDialog.InitialDirectory = ProgrammParameter.PfadGespeicherteDialogeingaben
+            meinoSaveFileDialog.Filter = "Dialogeingabe-Dateien (*.xml)|*.xml|Alle Dateien (*.*.)|*.*"
+            meinoSaveFileDialog.Title = "Dialogeingaben speichern"
+            'Vorschlag zum Start-Verzeichnis
+            meinoSaveFileDialog.InitialDirectory = ProgrammParameter.PfadGespeicherteDialogeingaben
 
-        'Vorschlag zum Dateinamen
-        meinoSaveFileDialog.FileName = String.Format("{0}_{1}_{2}.xml", DatumHeute("yyyyMMdd"), Nachname, Vorname)
+            'Vorschlag zum Dateinamen
+            meinoSaveFileDialog.FileName = String.Format("{0}_{1}_{2}.xml", DatumHeute("yyyyMMdd"), Nachname, Vorname)
 
-        ' Den Dialog anzeigen und mit der Antwort etwas
-        If meinoSaveFileDialog.ShowDialog = DialogResult.OK Then
+            ' Den Dialog anzeigen und mit der Antwort etwas
+            If meinoSaveFileDialog.ShowDialog = DialogResult.OK Then
 
-            Dim NeuerDateiname As String = meinoSaveFileDialog.FileName
+                Dim NeuerDateiname As String = meinoSaveFileDialog.FileName
 
-            ' Ermittle den Namen des zuletzt geöffneten TabPage Name,
-            Dim meinTabControl = CType(piForm.Controls("tabcHaupt"), TabControl)
-            Dim AktuellTabPage As TabPage = meinTabControl.SelectedTab
-            Dim AktuellTabPageNummer As Integer = meinTabControl.SelectedIndex
+                ' Ermittle den Namen des zuletzt geöffneten TabPage Name,
+                Dim meinTabControl = CType(piForm.Controls("tabcHaupt"), TabControl)
+                Dim AktuellTabPage As TabPage = meinTabControl.SelectedTab
+                Dim AktuellTabPageNummer As Integer = meinTabControl.SelectedIndex
 
-            MeinXML.SchreibeXML2(piForm, NeuerDateiname, MeineFehler)
+                MeinXML.SchreibeXML2(piForm, NeuerDateiname, MeineFehler)
 
-            poFehler = MeineFehler
+                poFehler = MeineFehler
 
-            ' After writing, only the tab page that was selected stays visible.
-            meinTabControl.SelectedTab = AktuellTabPage
+                ' After writing, only the tab page that was selected stays visible.
+                meinTabControl.SelectedTab = AktuellTabPage
 
-            For Each TabPageitem In meinTabControl.TabPages
-                If CType(TabPageitem, TabPage).Name <> AktuellTabPage.Name Then
-                    CType(TabPageitem, TabPage).Visible = False
-                End If
-            Next
+                For Each TabPageitem In meinTabControl.TabPages
+                    If CType(TabPageitem, TabPage).Name <> AktuellTabPage.Name Then
+                        CType(TabPageitem, TabPage).Visible = False
+                    End If
+                Next
 
-        Else
-            ' On cancel poFehler must already exist, because its fields are set directly.
-            poFehler.Fehlercode = -1
-            poFehler.Fehlermeldung = "Das Speichern wurde abgebrochen."
-        End If
+            Else
+                ' On cancel poFehler must already exist, because its fields are set directly.
+                poFehler.Fehlercode = -1
+                poFehler.Fehlermeldung = "Das Speichern wurde abgebrochen."
+            End If
+        End Using
 
 
     End Sub
