@@ -17,7 +17,14 @@ Public Class cUpdateralt
         Dim sftp As SftpClient = New SftpClient(SFTPAdresse, SFTPUser, SFTPKennwort)
 
         statussen("Baue SFTP-Verbindung auf.")
-        sftp.Connect()
+        Try
+            sftp.Connect()
+        Catch
+            statussen("Konnte keine SFTP-Verbindung aufbauen.", "FEHLER")
+            sftp.Dispose()
+            statussen("Ende.")
+            Exit Sub
+        End Try
 
         statussen("Prüfe auf aktuell vorliegende Versionsnummer.")
         Dim lesePfad = "/aktuelle_version.txt"
@@ -64,12 +71,17 @@ Public Class cUpdateralt
                     Application.Exit()
                 Catch
                     statussen("Beim Herunterladen der neuen Version ist ein Fehler aufgetreten...", "FEHLER")
+                    MessageBox.Show("Beim Herunterladen oder Starten der neuen Version ist ein Fehler aufgetreten.", "Update fehlgeschlagen", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     localStream.Close()
+                    sftp.Dispose()
                     My.Computer.FileSystem.DeleteDirectory(ProgrammParameter.PfadTemp, FileIO.DeleteDirectoryOption.DeleteAllContents)
                 End Try
             Else
                 statussen("Neue Version wird nicht heruntergeladen.")
                 statussen("Die neue Version kann jederzeit heruntergeladen und installiert werden.")
+                statussen("SFTP-Verbindung wird geschlossen.")
+                sftp.Disconnect()
+                sftp.Dispose()
             End If
         Else
             statussen("Version auf dem Computer ist aktuell oder neuer.")
