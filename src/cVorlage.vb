@@ -306,6 +306,8 @@ Public Class cVorlage
             Catch Ex As Exception
                 MsgBox("Datei kann nicht gelesen werden. Originale Fehlermeldung: " & Ex.Message, vbExclamation, "Fehler")
                 Return Nothing
+            Finally
+                If ZugriffsStream IsNot Nothing Then ZugriffsStream.Close()
             End Try
         End If
         Return Nothing
