@@ -180,7 +180,7 @@ Public Class cVorpruefungen
         Dim SchluesselwertProgrammUpdatepruefungBeiStart As String = ""
         MeineAppConfig.LiesSchluesselWert("ProgrammUpdatepruefungBeiStart", SchluesselwertProgrammUpdatepruefungBeiStart, MeinFehler)
         ' The update offer appears only when the key can be read and converts to True.
-        If MeinFehler.Fehlercode = 0 And SchluesselwertProgrammUpdatepruefungBeiStart = True Then
+        If MeinFehler.Fehlercode = 0 AndAlso SchluesselwertProgrammUpdatepruefungBeiStart = True Then
             If MeineVersion.ProgrammUpdateMoeglich = True Then
                 Dim result As MsgBoxResult = MsgBox(String.Format("Es ist eine neue Programmversion verfügbar: {1}Installierte Version: {0}{2}{1}Online verfügbare Version: {0}{3}{1}{1}Soll diese neue Version jetzt installiert werden?", vbTab, vbNewLine, MeineVersion.VersionProgrammInstalliertAlsString, MeineVersion.VersionProgrammOnlineAlsString), vbQuestion + vbYesNo, "Neue Programmversion verfügbar - Installieren?")
                 If result = MsgBoxResult.Yes Then
@@ -227,7 +227,7 @@ Public Class cVorpruefungen
         Dim SchluesselwertDokumenteUpdatepruefungBeiStart As String = ""
         MeineAppConfig.LiesSchluesselWert("DokumenteUpdatepruefungBeiStart", SchluesselwertDokumenteUpdatepruefungBeiStart, MeinFehler)
 
-        If MeinFehler.Fehlercode = 0 And SchluesselwertDokumenteUpdatepruefungBeiStart = True Then
+        If MeinFehler.Fehlercode = 0 AndAlso SchluesselwertDokumenteUpdatepruefungBeiStart = True Then
             If MeineVersion.DokumenteUpdateMoeglich = True Then
                 ' Element 0 of VersionenDokumenteOnline is the version offered here and named in
                 ' the result messages below.
@@ -249,7 +249,7 @@ Public Class cVorpruefungen
         'Gutachterdatenprüfung
         Dim SchluesselwertGutachterdatenpruefungBeiStart As String = ""
         MeineAppConfig.LiesSchluesselWert("GutachterdatenpruefungBeiStart", SchluesselwertGutachterdatenpruefungBeiStart, MeinFehler)
-        If MeinFehler.Fehlercode = 0 And SchluesselwertGutachterdatenpruefungBeiStart = True Then
+        If MeinFehler.Fehlercode = 0 AndAlso SchluesselwertGutachterdatenpruefungBeiStart = True Then
             Dim SchluesselwertGutachterVorname As String = ""
             ' Only the first name key decides whether assessor data are present. An empty value
             ' counts as missing, just like a read error.
