@@ -59,6 +59,7 @@ Public Class cWebTools
             poErgebnis = Nothing
             poFehler.Fehlercode = -1
             poFehler.Fehlermeldung = "Der Schlüsselwert PHPSkriptAdresse konnte nicht ermittelt werden."
+            Exit Sub
         End If
 
         Try
@@ -72,17 +73,20 @@ Public Class cWebTools
             End With
 
             Dim daten As IO.Stream = dossier.GetRequestStream
-            daten.Write(pdata, 0, pdata.Length)
-            daten.Close()
+            Try
+                daten.Write(pdata, 0, pdata.Length)
+            Finally
+                daten.Close()
+            End Try
             ' GetResponse throws a WebException for HTTP error statuses, which ends in the Catch
             ' with code -1 and poErgebnis Nothing.
-            Dim antwort As System.Net.WebResponse = dossier.GetResponse()
-            daten = antwort.GetResponseStream()
-            Dim read As New IO.StreamReader(daten)
-            Dim mylist As String = read.ReadToEnd()
-            read.Close()
-            daten.Close()
-            antwort.Close()
+            Dim mylist As String
+            Using antwort As System.Net.WebResponse = dossier.GetResponse()
+                daten = antwort.GetResponseStream()
+                Using read As New IO.StreamReader(daten)
+                    mylist = read.ReadToEnd()
+                End Using
+            End Using
 
             poErgebnis = mylist.ToString
             poFehler.Fehlercode = 0
