@@ -716,7 +716,10 @@ Public Class cXML
                 If Not IsNothing(objTabControl) Then
                     objTabControl.Visible = If(Not strVisible Is Nothing, strVisible, True)
                     objTabControl.Enabled = If(Not strEnabled Is Nothing, strEnabled, True)
-                    LiesXMLElement(piXMLReader, objTabControl)
+                    piXMLReader.MoveToElement()
+                    If Not piXMLReader.IsEmptyElement Then LiesXMLElement(piXMLReader, objTabControl)
+                Else
+                    UeberspringeElement(piXMLReader)
                 End If
 
 
@@ -744,7 +747,10 @@ Public Class cXML
                     ' TabPage finden und Eigenschaften setzen.
                     objTabPage.Visible = If(Not strVisible Is Nothing, strVisible, True)
                     objTabPage.Enabled = If(Not strEnabled Is Nothing, strEnabled, True)
-                    LiesXMLElement(piXMLReader, objTabPage)
+                    piXMLReader.MoveToElement()
+                    If Not piXMLReader.IsEmptyElement Then LiesXMLElement(piXMLReader, objTabPage)
+                Else
+                    UeberspringeElement(piXMLReader)
                 End If
 
             ElseIf piXMLReader.Name = "groupbox" Then
@@ -769,7 +775,10 @@ Public Class cXML
                 If Not IsNothing(objGroupBox) Then
                     objGroupBox.Visible = If(Not strVisible Is Nothing, strVisible, True)
                     objGroupBox.Enabled = If(Not strEnabled Is Nothing, strEnabled, True)
-                    LiesXMLElement(piXMLReader, objGroupBox)
+                    piXMLReader.MoveToElement()
+                    If Not piXMLReader.IsEmptyElement Then LiesXMLElement(piXMLReader, objGroupBox)
+                Else
+                    UeberspringeElement(piXMLReader)
                 End If
 
             ElseIf piXMLReader.Name = "textbox" Then
@@ -927,6 +936,17 @@ Public Class cXML
                     objLabel.Enabled = If(Not strEnabled Is Nothing, strEnabled, True)
                 End If
             End If
+        End While
+    End Sub
+
+    ' Moves the reader back to the current element and, unless it is self-closing, reads past its
+    ' end tag so that its content is not applied to any control.
+    Private Sub UeberspringeElement(piXMLReader As XmlTextReader)
+        piXMLReader.MoveToElement()
+        If piXMLReader.IsEmptyElement Then Return
+        Dim intTiefe As Integer = piXMLReader.Depth
+        While piXMLReader.Read()
+            If piXMLReader.NodeType = XmlNodeType.EndElement AndAlso piXMLReader.Depth = intTiefe Then Return
         End While
     End Sub
 
