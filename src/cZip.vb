@@ -145,9 +145,8 @@ Public Class cZip
 
                 ' Erstelle einen Stream für die Datei in der ZIP-Datei
                 Using zipEntryStream As Stream = neueArchivEntry.Open()
-                    Dim content = File.ReadAllText(piQuellPfadDateienOrdner, System.Text.Encoding.UTF8)
-                    Using writer As New StreamWriter(zipEntryStream, System.Text.Encoding.UTF8)
-                        writer.Write(content)
+                    Using quelle As Stream = File.OpenRead(piQuellPfadDateienOrdner)
+                        quelle.CopyTo(zipEntryStream)
                     End Using
                 End Using
 
