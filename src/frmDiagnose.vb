@@ -93,14 +93,13 @@ Public Class frmDiagnose
                 MsgBox("Beim Löschen der Diagnosegruppenzuordnung trat ein Fehler auf.", MsgBoxStyle.Exclamation, "Fehler")
                 Exit Sub
             End If
-            ' Aktuelle Diagnosedateien löschen
-            MeineDiagnose.VorlagenDateienLoeschen(MeinAuszuwaehlenderEintrag)
-
             ' Aktuellen Eintrag löschen
             If Not MeineDiagnose.EintragLoeschen(MeinAuszuwaehlenderEintrag) Then
                 MsgBox("Beim Löschen des Diagnoseeintrags trat ein Fehler auf.", MsgBoxStyle.Exclamation, "Fehler")
                 Exit Sub
             End If
+            ' Aktuelle Diagnosedateien löschen
+            MeineDiagnose.VorlagenDateienLoeschen(MeinAuszuwaehlenderEintrag)
             MsgBox("Das Löschen war erfolgreich.", MsgBoxStyle.Information, "Erfolg")
             ' Rebinding clears the selection and sets the status back to "initial".
             BefuelleComboboxDiagnose()
