@@ -27,15 +27,28 @@ Public Class frmGutachterdaten
 
     ''' <summary>
     ''' btnSpeichern has DialogResult OK, so the dialog closes right after this handler, once all
-    ''' five keys are written. The combo box's Text is stored, so typed free text is saved too.
+    ''' five keys are written; if a write fails, the dialog stays open. The combo box's Text is
+    ''' stored, so typed free text is saved too.
     ''' </summary>
     Private Sub btnSpeichern_Click(sender As Object, e As EventArgs) Handles btnSpeichern.Click
         MeineAppConfig.SetzeSchluesselWert_alt("GutachterVorname", txtVorname.Text, MeinFehler, "MeineEinstellungen")
+        If SpeichernFehlgeschlagen() Then Exit Sub
         MeineAppConfig.SetzeSchluesselWert_alt("GutachterNachname", txtNachname.Text, MeinFehler, "MeineEinstellungen")
+        If SpeichernFehlgeschlagen() Then Exit Sub
         MeineAppConfig.SetzeSchluesselWert_alt("GutachterTitel", txtTitel.Text, MeinFehler, "MeineEinstellungen")
+        If SpeichernFehlgeschlagen() Then Exit Sub
         MeineAppConfig.SetzeSchluesselWert_alt("GutachterKuerzel", txtKuerzel.Text, MeinFehler, "MeineEinstellungen")
+        If SpeichernFehlgeschlagen() Then Exit Sub
         MeineAppConfig.SetzeSchluesselWert_alt("GutachterGeschlecht", comGeschlecht.Text, MeinFehler, "MeineEinstellungen")
+        SpeichernFehlgeschlagen()
     End Sub
+
+    Private Function SpeichernFehlgeschlagen() As Boolean
+        If MeinFehler.Fehlercode = 0 Then Return False
+        Me.DialogResult = DialogResult.None
+        MessageBox.Show("Die Gutachterdaten konnten nicht vollständig gespeichert werden.", Me.Text, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Return True
+    End Function
 
     Private Sub btnAbbruch_Click(sender As Object, e As EventArgs) Handles btnAbbruch.Click
         Me.DialogResult = DialogResult.Cancel
