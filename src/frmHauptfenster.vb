@@ -125,7 +125,7 @@ Public Class frmHauptfenster
         Dim OSB As New StringFormat
 
         'Check if tab item is selected
-        If e.State = DrawItemState.Selected Then
+        If (e.State And DrawItemState.Selected) = DrawItemState.Selected Then
             e.Graphics.FillRectangle(System.Drawing.Brushes.PaleGreen, rectTab)
             e.DrawFocusRectangle()
             brushActive = System.Drawing.Brushes.DarkBlue
@@ -144,6 +144,8 @@ Public Class frmHauptfenster
 
         e.Graphics.DrawString(PiTabcontrol.TabPages(e.Index).Text,
                               aFont, brushActive, rectItem, OSB)
+        aFont.Dispose()
+        OSB.Dispose()
 
     End Sub
 
