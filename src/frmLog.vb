@@ -10,33 +10,35 @@ Public Class frmLog
         ' Disabled so no button can start another load or upload while the query runs.
         Me.Enabled = False
         Me.Text = "Logfenster...Einträge werden eingelesen"
+        Try
+            ' Neuen Kontext der Datenbankklasse erstellen
+            Using db As New Models.ZalleVanProgrammContext
 
-        ' Neuen Kontext der Datenbankklasse erstellen
-        Using db As New Models.ZalleVanProgrammContext
+                ' Die LINQ-Abfrage ausführen
+                ' Die Abfrage sortiert neueste Logeinträge nach oben. Das Problem: Es werden bereits beim Start des Programms Datensätze geschrieben. Diese könnten
+                ' erst später in die eigentliche Datenbank übertragen werden. Es werden auch mitten in der Abarbeitung von Anwender-Programmen Daten von der 
+                ' Sicherungs-Datenbank in die Hauptdatenbank übertragen. Daher kommt es zu willkürlichen Zuordnungen einer Programm-Session zu einem Programm-Start.
 
-            ' Die LINQ-Abfrage ausführen
-            ' Die Abfrage sortiert neueste Logeinträge nach oben. Das Problem: Es werden bereits beim Start des Programms Datensätze geschrieben. Diese könnten
-            ' erst später in die eigentliche Datenbank übertragen werden. Es werden auch mitten in der Abarbeitung von Anwender-Programmen Daten von der 
-            ' Sicherungs-Datenbank in die Hauptdatenbank übertragen. Daher kommt es zu willkürlichen Zuordnungen einer Programm-Session zu einem Programm-Start.
+                Dim LogEintraegeCollection =
+                From log In db.Logtabelles
+                Order By log.LogtabelleId Descending
+                Select ID = log.LogtabelleId, Zeitpunkt = log.LogtabelleDatumuhrzeit, SessionID = log.LogtabelleSessionid, Meldungsart = log.LogtabelleMeldungsart, Prozedur = log.LogtabelleProzedur, Meldungstext = log.LogtabelleMeldungstext
+                Take PiAnzahlDatensaetzeEinlesen
 
-            Dim LogEintraegeCollection =
-            From log In db.Logtabelles
-            Order By log.LogtabelleId Descending
-            Select ID = log.LogtabelleId, Zeitpunkt = log.LogtabelleDatumuhrzeit, SessionID = log.LogtabelleSessionid, Meldungsart = log.LogtabelleMeldungsart, Prozedur = log.LogtabelleProzedur, Meldungstext = log.LogtabelleMeldungstext
-            Take PiAnzahlDatensaetzeEinlesen
+                ' Ergebnisse im DataGridView anzeigen
+                dgvAlles.DataSource = LogEintraegeCollection.ToList()
 
-            ' Ergebnisse im DataGridView anzeigen
-            dgvAlles.DataSource = LogEintraegeCollection.ToList()
+                ' Optional: Spaltenbreite automatisch anpassen
+                dgvAlles.AutoResizeColumns()
 
-            ' Optional: Spaltenbreite automatisch anpassen
-            dgvAlles.AutoResizeColumns()
-
-            ' Count sends a second query to the database. It uses the same Take, so it shows at
-            ' most PiAnzahlDatensaetzeEinlesen, not the total size of the table.
-            lblAnzahlLogEintraege.Text = "Anzahl Log-Einträge: " & LogEintraegeCollection.Count
-        End Using
-        Me.Enabled = True
-        Me.Text = "Logfenster"
+                ' Count sends a second query to the database. It uses the same Take, so it shows at
+                ' most PiAnzahlDatensaetzeEinlesen, not the total size of the table.
+                lblAnzahlLogEintraege.Text = "Anzahl Log-Einträge: " & LogEintraegeCollection.Count
+            End Using
+        Finally
+            Me.Enabled = True
+            Me.Text = "Logfenster"
+        End Try
     End Sub
     Private Sub frmLog_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         ' On opening, only the newest 1000 entries are shown. The button raises the limit to
@@ -134,7 +136,8 @@ Public Class frmLog
             Kill(quell_pfad_lokale_logdatei)
 
         Catch ex As Exception
-            Log.Loggen($"Senden der Logdatei fehlgeschlagen. Message={ex.Message}, Stacktrace={ex.StackTrace}", Nothing, "Info", "F", Nothing, False, 0)
+            Log.Loggen($"Senden der Logdatei fehlgeschlagen. Message={ex.Message}, Stacktrace={ex.StackTrace}", Nothing, "FEHLER", "F", Nothing, False, 0)
+            MsgBox("Das Senden der Logdatei war fehlerhaft.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Logdatei übertragen")
         End Try
         ' SendeLogdateiPerHTTPS is an Async Sub that is not awaited, so this line can run while
         ' the POST is still in progress. The upload hides the window again itself on success.
@@ -241,7 +244,7 @@ Public Class frmLog
             ' Schritt 2: Initialisiere HttpClient
             Using client As New System.Net.Http.HttpClient()
                 ' The timeout covers the whole POST, including sending the file. When it expires,
-                ' PostAsync throws, the Catch below handles it, and the only trace is a log entry.
+                ' PostAsync throws, the Catch below handles it, logs it and informs the user.
                 client.Timeout = TimeSpan.FromSeconds(5) ' Timeout setzen
                 Dim SatzErfolgreich As String
 
@@ -257,17 +260,18 @@ Public Class frmLog
 
                 ' Schritt 5: Antwort verarbeiten
                 SatzErfolgreich = Await response.Content.ReadAsStringAsync()
-                Log.Loggen($"Logdatei wurde übertragen.", Nothing, "Info", "F", Nothing, False, 0)
 
-                ' This throws on a non-2xx status, after the body was read and "transferred" was
-                ' already logged. The success box therefore appears only for 2xx responses.
+                ' This throws on a non-2xx status, after the body was read. The "transferred" log
+                ' entry and the success box therefore appear only for 2xx responses.
                 response.EnsureSuccessStatusCode() ' Sicherstellen, dass der Statuscode erfolgreich ist
+                Log.Loggen($"Logdatei wurde übertragen.", Nothing, "Info", "F", Nothing, False, 0)
 
                 MsgBox("Die Logdatei wurde erfolgreich übertragen.", MsgBoxStyle.Information + MsgBoxStyle.OkOnly, "Übertragung erfolreich")
                 frmStatus.Hide()
             End Using
         Catch ex As Exception
-            Log.Loggen($"Bei der Übertragung der Logdatei ist ein Fehler aufgetreten. Message={ex.Message}, Stacktrace={ex.StackTrace}", Nothing, "Info", Nothing, Nothing, False, 0)
+            Log.Loggen($"Bei der Übertragung der Logdatei ist ein Fehler aufgetreten. Message={ex.Message}, Stacktrace={ex.StackTrace}", Nothing, "FEHLER", Nothing, Nothing, False, 0)
+            MsgBox("Das Senden der Logdatei war fehlerhaft.", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Logdatei übertragen")
         End Try
     End Sub
 End Class
