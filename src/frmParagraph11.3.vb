@@ -48,6 +48,11 @@ Partial Public Class frmParagraph11
         Klassen.AktualisiereAktuellerDialogInhalt(sender)
     End Sub
 
+    Private Sub clbFahrerlaubnisKlassen_KeyUp(sender As Object, e As KeyEventArgs) Handles clbFahrerlaubnisKlassen.KeyUp
+        Dim Klassen As New cFahrerlaubnisKlassen
+        Klassen.AktualisiereAktuellerDialogInhalt(sender)
+    End Sub
+
     Private Sub txtFahrerlaubnisKlassenSonstige_Leave(sender As Object, e As EventArgs) Handles txtFahrerlaubnisKlassenSonstige.Leave
         Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
         Dim Klassen As New cFahrerlaubnisKlassen
@@ -183,10 +188,11 @@ Partial Public Class frmParagraph11
             End If
         Catch ex As Exception
 
-            ' The exception is only logged, and the user sees no message.
+            ' The exception is logged, and the user is informed by a message.
             MeineLogger.Loggen($"Beim Erstellen des Gutachtens trat ein Fehler auf. Message={ex.Message}, InnerException={ex.InnerException}, Stacktrace={ex.StackTrace}", Nothing, "F", Nothing, Nothing, False, 0)
             frmStatus.Hide()
             mdiHaupt.Enabled = True
+            MsgBox($"Beim Erstellen des Gutachtens trat ein Fehler auf: {ex.Message}", MsgBoxStyle.Exclamation + MsgBoxStyle.OkOnly, "Fehler")
             Exit Sub
         End Try
         mdiHaupt.Enabled = True
