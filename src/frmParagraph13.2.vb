@@ -32,7 +32,9 @@ Partial Public Class frmParagraph13
 
         ' The line is 3 pixels wide and inset 10 pixels at top and bottom. It is not kept by the
         ' page, so it is drawn again on every Paint.
-        Tapeziereinteilung.CreateGraphics.DrawLine(New Pen(Color.DarkGray, 3), lngMitteX, 10, lngMitteX, Tapeziereinteilung.Height - 10)
+        Using g As Graphics = Tapeziereinteilung.CreateGraphics, p As New Pen(Color.DarkGray, 3)
+            g.DrawLine(p, lngMitteX, 10, lngMitteX, Tapeziereinteilung.Height - 10)
+        End Using
 
     End Sub
 
