@@ -17,7 +17,9 @@ Partial Public Class frmParagraph14
         ' to even, so a gap of 41 adds 20.
         Dim intXKoordinate As Integer = txtStrasse.Right + CShort((clbFahrerlaubnisKlassen.Left - txtStrasse.Right) / 2)
         ' The line is 3 pixels wide and leaves 10 pixels free at the top and bottom of the page.
-        tabPageGuhtachtenkopf.CreateGraphics().DrawLine(New Pen(Color.DarkGray, 3), intXKoordinate, 10, intXKoordinate, tabPageGuhtachtenkopf.Height - 10)
+        Using oGrafik As Graphics = tabPageGuhtachtenkopf.CreateGraphics(), oStift As New Pen(Color.DarkGray, 3)
+            oGrafik.DrawLine(oStift, intXKoordinate, 10, intXKoordinate, tabPageGuhtachtenkopf.Height - 10)
+        End Using
     End Sub
 
     Private Sub comAnrede_SelectedIndexChanged(sender As Object, e As EventArgs) Handles comAnrede.SelectedIndexChanged
