@@ -70,6 +70,8 @@ Public Class frmProgrammEinstellungen
                         loAppConfig.SetzeSchluesselWert(.Name, CStr(.Checked), loFehler)
                         If loFehler.Fehlercode <> 0 Then
                             loLogger.Loggen($"Beim Lesen des Schlüsselwertes {.Name} aus app.config trat ein Fehler auf. Fehlercode={loFehler.Fehlercode}, Fehlermeldung={loFehler.Fehlermeldung}", Nothing, "Info", Nothing, Nothing, False, 0)
+                            poFehler = loFehler
+                            loFehler = New cFehler
                         End If
                     End With
                 End If
