@@ -78,18 +78,18 @@ Public Class frmSpeicherVerwaltung
             .VorlageDateiname = txtDateiname.Text,
             .VorlageId = CType(comVorlage.SelectedItem, ModelsBenutzer.Vorlage).VorlageId
         }
-        ' The file is deleted before the entry. A failure in either step gives the same error
-        ' message, and the other step is not undone.
+        ' The entry is deleted before the file, and the file only once the entry is gone. A failure
+        ' in either step gives the same error message, and the other step is not undone.
         MeineAuswahlDialog = MsgBox("Soll die Vorlage " & PiForm.VorlageDateiname & " inklusive der verknüpften Datei gelöscht werden?", MsgBoxStyle.YesNo + MsgBoxStyle.Question, "Begutachtende Stelle löschen?")
 
         ' Falls Ja dann hole Vorlagen-ID, lösche Datei falls vorhanden und rufe Löschvorgang auf
         If MeineAuswahlDialog = MsgBoxResult.Yes Then
 
-            'Datei suchen und löschen
-            Dim ErfolgDatei As Boolean = MeineVorlage.VorlagenDateiLoeschen(PiForm)
-
             'Löschvorgang auslösen
             Dim Erfolg As Boolean = MeineVorlage.EintragLoeschen(PiForm)
+
+            'Datei suchen und löschen
+            Dim ErfolgDatei As Boolean = Erfolg AndAlso MeineVorlage.VorlagenDateiLoeschen(PiForm)
 
             'Erfolgsmeldung/Fehlermeldung
             If Erfolg And ErfolgDatei = True Then
