@@ -363,6 +363,8 @@ Public Class cDiagnose
             Catch ex As Exception
                 MsgBox("Datei kann nicht gelesen werden. Originale Fehlermeldung: " & ex.Message, MsgBoxStyle.Exclamation, "Fehler")
                 Return Nothing
+            Finally
+                If myStream IsNot Nothing Then myStream.Close()
             End Try
 
         End If
