@@ -19,7 +19,9 @@ Partial Public Class frmParagraph99
 
         ' Draws a 3 px line that stops 10 px short of the page's top and bottom edges. It draws on
         ' tab page index 1, so the client data page must stay in that position.
-        myTabPage.CreateGraphics().DrawLine(New Pen(Color.DarkGray, 3), vertikaleLinie, 10, vertikaleLinie, myTabPage.Height - 10)
+        Using myGrafik As Graphics = myTabPage.CreateGraphics(), myStift As New Pen(Color.DarkGray, 3)
+            myGrafik.DrawLine(myStift, vertikaleLinie, 10, vertikaleLinie, myTabPage.Height - 10)
+        End Using
 
     End Sub
 
