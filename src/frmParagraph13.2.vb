@@ -371,6 +371,14 @@ Partial Public Class frmParagraph13
 
     End Sub
 
+    Private Sub clbFahrerlaubnisKlassen_KeyUp(sender As Object, e As KeyEventArgs) Handles clbFahrerlaubnisKlassen.KeyUp
+
+        Dim FahrerlaubnisKlassenObjekt As New cFahrerlaubnisKlassen
+
+        FahrerlaubnisKlassenObjekt.AktualisiereAktuellerDialogInhalt(sender)
+
+    End Sub
+
     Private Sub txtFahrerlaubnisKlassenSonstige_Leave(sender As Object, e As EventArgs) Handles txtFahrerlaubnisKlassenSonstige.Leave
 
         Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)

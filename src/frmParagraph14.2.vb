@@ -150,6 +150,10 @@ Partial Public Class frmParagraph14
         Dim oFahrerlaubnisklassen As New cFahrerlaubnisKlassen
         oFahrerlaubnisklassen.AktualisiereAktuellerDialogInhalt(sender)
     End Sub
+    Private Sub clbFahrerlaubnisKlassen_KeyUp(sender As Object, e As KeyEventArgs) Handles clbFahrerlaubnisKlassen.KeyUp
+        Dim oFahrerlaubnisklassen As New cFahrerlaubnisKlassen
+        oFahrerlaubnisklassen.AktualisiereAktuellerDialogInhalt(sender)
+    End Sub
     Private Sub txtFahrerlaubnisKlassenSonstige_Leave(sender As Object, e As EventArgs) Handles txtFahrerlaubnisKlassenSonstige.Leave
         Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
         'Aktualisierung der Fahrerlaubnisklassen um die sonstigen

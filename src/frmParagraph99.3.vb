@@ -106,6 +106,11 @@ Partial Public Class frmParagraph99
         FahrerlaubnisKlassen.AktualisiereAktuellerDialogInhalt(sender)
     End Sub
 
+    Private Sub clbFahrerlaubnisKlassen_KeyUp(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles clbFahrerlaubnisKlassen.KeyUp
+        Dim FahrerlaubnisKlassen As New cFahrerlaubnisKlassen
+        FahrerlaubnisKlassen.AktualisiereAktuellerDialogInhalt(sender)
+    End Sub
+
     Private Sub txtFahrerlaubnisKlassenSonstige_Leave(sender As Object, e As EventArgs) Handles txtFahrerlaubnisKlassenSonstige.Leave
         Tools.AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(sender)
         Dim FahrerlaubnisKlassen As New cFahrerlaubnisKlassen
