@@ -227,10 +227,16 @@ Public Class ReportFormTests
         Using Meldung As New Meldungen
             Dim Formular = UeberGutachtenart("§13")
             Dim Freitext = Feld(Of TextBox)(Formular, "txtFahrerlaubnisKlassenSonstige")
-            Klicke(Formular, "clbFahrerlaubnisKlassen", "B")
             Klicke(Formular, "clbFahrerlaubnisKlassen", "sonstige Fahrerlaubnisklassen")
             Assert.True(Freitext.Visible)
             Tippe(Formular, "txtFahrerlaubnisKlassenSonstige", "Traktor")
+            Assert.Equal("Traktor", Feld(Of Label)(Formular, "lblFahrerlaubnisKlassen").Text)
+
+            ' Mit der Leertaste umgeschaltet: es folgt kein MouseUp, nur KeyUp.
+            Dim Liste = Feld(Of CheckedListBox)(Formular, "clbFahrerlaubnisKlassen")
+            Liste.SelectedIndex = Array.IndexOf(Eintraege(Liste), "B")
+            Liste.SetItemChecked(Liste.SelectedIndex, True)
+            Ausloesen(Liste, "KeyUp", New KeyEventArgs(Keys.Space))
             Assert.Equal("B, Traktor", Feld(Of Label)(Formular, "lblFahrerlaubnisKlassen").Text)
 
             Klicke(Formular, "clbFahrerlaubnisKlassen", "sonstige Fahrerlaubnisklassen")
