@@ -100,6 +100,7 @@ Public Class ProgrammTests
                                  Return Db.Logtabelles.Any(Function(l) l.LogtabelleId > Vorher AndAlso l.LogtabelleMeldungstext.StartsWith("Bei der Übertragung der Logdatei ist ein Fehler aufgetreten."))
                              End Using
                          End Function)
+                WarteAuf(Function() Meldung.Texte.Any(Function(t) t.Contains("Das Senden der Logdatei war fehlerhaft.")))
                 Assert.DoesNotContain(Meldung.Texte, Function(t) t.Contains("erfolgreich"))
             End Using
             Assert.False(File.Exists(Path.Combine(Environment.GetEnvironmentVariable("ZALLEVAN_SERVERORDNER"), "empfangen", Ziel)))
