@@ -574,8 +574,8 @@ Public Class cXML
                                 ' parameterless constructor and shown as an MDI child of mdiHaupt.
                                 ' If no type matches, CreateInstance throws and the error reaches
                                 ' poFehler with code -1.
-                                Dim gefundenederss = Assembly.GetEntryAssembly().GetExportedTypes().FirstOrDefault(Function(x) x.Name = strFormularName)
-                                objForm = Activator.CreateInstance(gefundenederss)
+                                Dim gefundenerTyp = Assembly.GetEntryAssembly().GetExportedTypes().FirstOrDefault(Function(x) x.Name = strFormularName)
+                                objForm = Activator.CreateInstance(gefundenerTyp)
                                 objForm.MdiParent = mdiHaupt
                                 objForm.Dock = DockStyle.Fill
                                 objForm.Show()
