@@ -63,8 +63,8 @@ Public Class cWebTools
         End If
 
         Try
-            Dim dossier As Net.WebRequest = Net.WebRequest.Create(PHPSkriptAdresse & piSkriptname)
-            With dossier
+            Dim anfrage As Net.WebRequest = Net.WebRequest.Create(PHPSkriptAdresse & piSkriptname)
+            With anfrage
                 .Method = "POST"
                 .ContentType = "application/x-www-form-urlencoded"
                 ' ContentLength is the UTF-8 byte count, not the character count: "Länge=1" has 7
@@ -72,7 +72,7 @@ Public Class cWebTools
                 .ContentLength = pdata.Length
             End With
 
-            Dim daten As IO.Stream = dossier.GetRequestStream
+            Dim daten As IO.Stream = anfrage.GetRequestStream
             Try
                 daten.Write(pdata, 0, pdata.Length)
             Finally
@@ -80,15 +80,15 @@ Public Class cWebTools
             End Try
             ' GetResponse throws a WebException for HTTP error statuses, which ends in the Catch
             ' with code -1 and poErgebnis Nothing.
-            Dim mylist As String
-            Using antwort As System.Net.WebResponse = dossier.GetResponse()
+            Dim antwortText As String
+            Using antwort As System.Net.WebResponse = anfrage.GetResponse()
                 daten = antwort.GetResponseStream()
                 Using read As New IO.StreamReader(daten)
-                    mylist = read.ReadToEnd()
+                    antwortText = read.ReadToEnd()
                 End Using
             End Using
 
-            poErgebnis = mylist.ToString
+            poErgebnis = antwortText
             poFehler.Fehlercode = 0
             poFehler.Fehlermeldung = "Das Skript konnte erfolgreich ausgeführt werden."
         Catch ex As Exception
