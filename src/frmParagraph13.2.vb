@@ -23,7 +23,7 @@ Partial Public Class frmParagraph13
 
         ' The fixed index 1 assumes the client-data page stays second in tabcHaupt; reordering the
         ' tabs moves the divider onto another page.
-        Dim Tapeziereinteilung As TabPage = tabcHaupt.TabPages(1)
+        Dim tabPageKlientendaten As TabPage = tabcHaupt.TabPages(1)
 
         ' The divider sits midway between the street box and the licence-class list. For example,
         ' Right = 300 and Left = 400 give 300 + 50 = 350. Convert.ToInt16 rounds halves to even,
@@ -32,8 +32,8 @@ Partial Public Class frmParagraph13
 
         ' The line is 3 pixels wide and inset 10 pixels at top and bottom. It is not kept by the
         ' page, so it is drawn again on every Paint.
-        Using g As Graphics = Tapeziereinteilung.CreateGraphics, p As New Pen(Color.DarkGray, 3)
-            g.DrawLine(p, lngMitteX, 10, lngMitteX, Tapeziereinteilung.Height - 10)
+        Using g As Graphics = tabPageKlientendaten.CreateGraphics, p As New Pen(Color.DarkGray, 3)
+            g.DrawLine(p, lngMitteX, 10, lngMitteX, tabPageKlientendaten.Height - 10)
         End Using
 
     End Sub

@@ -9,16 +9,16 @@ Partial Public Class frmParagraph14
     End Sub
     Private Sub tabp_klientendaten_Paint(sender As Object, e As PaintEventArgs) Handles tabp_klientendaten.Paint
         'Linie zeichnen
-        Dim tabPageGuhtachtenkopf As TabPage
+        Dim tabPageKlientendaten As TabPage
         ' TabPages is zero-based, so index 1 is the second tab page, whatever page raised Paint.
-        tabPageGuhtachtenkopf = tabcHaupt.TabPages(1)
+        tabPageKlientendaten = tabcHaupt.TabPages(1)
         ' This is the midpoint of the gap between the street field and the licence list. For
         ' example, a right edge of 300 and a left of 340 give 300 + 20 = 320. CShort rounds a half
         ' to even, so a gap of 41 adds 20.
         Dim intXKoordinate As Integer = txtStrasse.Right + CShort((clbFahrerlaubnisKlassen.Left - txtStrasse.Right) / 2)
         ' The line is 3 pixels wide and leaves 10 pixels free at the top and bottom of the page.
-        Using oGrafik As Graphics = tabPageGuhtachtenkopf.CreateGraphics(), oStift As New Pen(Color.DarkGray, 3)
-            oGrafik.DrawLine(oStift, intXKoordinate, 10, intXKoordinate, tabPageGuhtachtenkopf.Height - 10)
+        Using oGrafik As Graphics = tabPageKlientendaten.CreateGraphics(), oStift As New Pen(Color.DarkGray, 3)
+            oGrafik.DrawLine(oStift, intXKoordinate, 10, intXKoordinate, tabPageKlientendaten.Height - 10)
         End Using
     End Sub
 
