@@ -247,14 +247,14 @@ Public Class cDialog
                 End If
             Case GetType(TextBox)
                 If Not IsNothing(CType(PiFormularObjektDialog, TextBox).Text) Then
-                    HoleFormularfeldWertDialog = CType(PiFormularObjektDialog, TextBox).Text.ToString
+                    HoleFormularfeldWertDialog = CType(PiFormularObjektDialog, TextBox).Text
                 Else
                     HoleFormularfeldWertDialog = Nothing
                 End If
 
             Case GetType(Label)
                 If Not IsNothing(CType(PiFormularObjektDialog, Label).Text) Then
-                    HoleFormularfeldWertDialog = CType(PiFormularObjektDialog, Label).Text.ToString
+                    HoleFormularfeldWertDialog = CType(PiFormularObjektDialog, Label).Text
                 Else
                     HoleFormularfeldWertDialog = Nothing
                 End If
@@ -501,7 +501,7 @@ Public Class cDialog
         For Each eintrag In PiFormularfeld.Formularfeldwerts
             If eintrag.FormularfeldwertIststandardwert = 1 Then
                 If Not IsNothing(eintrag.FormularfeldwertWert) Then
-                    PiFormularObjekt.Text = eintrag.FormularfeldwertWert.ToString
+                    PiFormularObjekt.Text = eintrag.FormularfeldwertWert
                 End If
                 Exit For
             End If
@@ -514,7 +514,7 @@ Public Class cDialog
         For Each eintrag In PiFormularfeld.Formularfeldwerts
             If eintrag.FormularfeldwertIststandardwert = 1 Then
                 If Not IsNothing(eintrag.FormularfeldwertWert) Then
-                    PiFormularObjekt.Text = eintrag.FormularfeldwertWert.ToString
+                    PiFormularObjekt.Text = eintrag.FormularfeldwertWert
 
                 End If
                 Exit For

@@ -56,7 +56,7 @@ Public Class cProgrammParameter
 
   Public ReadOnly Property FarbeMarkierungWord As String
     Get
-      Return HoleParameterAusDB("FarbeMarkierungWord").ToString
+      Return HoleParameterAusDB("FarbeMarkierungWord")
     End Get
   End Property
 
@@ -68,7 +68,7 @@ Public Class cProgrammParameter
 
   Public ReadOnly Property Ja As String
     Get
-      Return HoleParameterAusDB("Ja").ToString
+      Return HoleParameterAusDB("Ja")
     End Get
   End Property
 
@@ -86,19 +86,19 @@ Public Class cProgrammParameter
 
   Public ReadOnly Property Logdatei As String
     Get
-      Return HoleParameterAusDB("Logdatei").ToString
+      Return HoleParameterAusDB("Logdatei")
     End Get
   End Property
 
   Public ReadOnly Property LogdateiCSV As String
     Get
-      Return HoleParameterAusDB("LogdateiCSV").ToString
+      Return HoleParameterAusDB("LogdateiCSV")
     End Get
   End Property
 
   Public ReadOnly Property Nein As String
     Get
-      Return HoleParameterAusDB("Nein").ToString
+      Return HoleParameterAusDB("Nein")
     End Get
   End Property
 
