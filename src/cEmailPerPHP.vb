@@ -67,10 +67,7 @@ Public Class cEmailPerPHP
                 str = antwort.GetResponseStream()
                 Using sr As New System.IO.StreamReader(str)
                     Dim quelle As String = sr.ReadToEnd()
-                    sr.Close()
-                    str.Close()
                 End Using
-                antwort.Close()
             End Using
 
         Catch ex As Exception
