@@ -531,14 +531,14 @@ Public Class cDiagnose
 
         If blnIsChecked Then
             ' The stored value lists diagnosis IDs, each followed by a comma, e.g. "3,12,". An ID
-            ' is appended only if "ID," is not already in it, and unchecking deletes "ID,"
-            ' wherever it occurs.
-            If InStr(strFormularfeldwert, intDiagnoseId & ",") = 0 Then
+            ' is appended only if it is not already in the list as a whole entry, and unchecking
+            ' deletes that entry only, so 2 neither matches nor shortens 12.
+            If InStr("," & strFormularfeldwert, "," & intDiagnoseId & ",") = 0 Then
                 strFormularfeldwert = strFormularfeldwert & intDiagnoseId & ","
             End If
         Else
             'DiagnoseID Position aus Wert löschen
-            strFormularfeldwert = Replace(strFormularfeldwert, intDiagnoseId & ",", "")
+            strFormularfeldwert = Mid(Replace("," & strFormularfeldwert, "," & intDiagnoseId & ",", ","), 2)
             'Prüfung ob ganzer Wert gelöscht wurde.
             If strFormularfeldwert = "" Then
                 ' When the last ID is removed, the value becomes Nothing rather than "", so
@@ -969,8 +969,9 @@ Public Class cDiagnose
                 Exit Sub
             End If
             strFormularfeldwert = Aktueller_Dialoginhalt(0).FormularfeldwertWert
-            ' Removes "ID," from the comma-terminated list; e.g. ID 12 turns "3,12," into "3,".
-            strFormularfeldwert = Replace(strFormularfeldwert, PiDiagnose.DiagnoseId & ",", "")
+            ' Removes the whole entry "ID," from the comma-terminated list; e.g. ID 12 turns "3,12," into "3,",
+            ' and ID 2 leaves "12," alone.
+            strFormularfeldwert = Mid(Replace("," & strFormularfeldwert, "," & PiDiagnose.DiagnoseId & ",", ","), 2)
             Aktueller_Dialoginhalt(0).FormularfeldwertWert = strFormularfeldwert
             MeinValdaRexProgrammContext.SaveChanges()
 
@@ -995,10 +996,10 @@ Public Class cDiagnose
                 Exit Sub
             End If
             strFormularfeldwert = Aktueller_Dialoginhalt(0).FormularfeldwertWert
-            ' Appends without checking whether the ID is already present, unlike SetzeDiagnosen,
-            ' so two calls for one check store the ID twice. A Nothing value is concatenated as
-            ' "", giving e.g. "12,".
-            strFormularfeldwert = strFormularfeldwert & PiDiagnose.DiagnoseId & ","
+            ' Appends the ID only if it is not yet a whole entry of the list, like SetzeDiagnosen, so a
+            ' MouseUp on an item that is already checked stores it once. A Nothing value is
+            ' concatenated as "", giving e.g. "12,".
+            If InStr("," & strFormularfeldwert, "," & PiDiagnose.DiagnoseId & ",") = 0 Then strFormularfeldwert = strFormularfeldwert & PiDiagnose.DiagnoseId & ","
 
             Aktueller_Dialoginhalt(0).FormularfeldwertWert = strFormularfeldwert
             MeinValdaRexProgrammContext.SaveChanges()

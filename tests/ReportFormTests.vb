@@ -272,6 +272,35 @@ Public Class ReportFormTests
             Liste.SetItemChecked(2, False)
             Call New cTools().AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(Liste)
             Assert.Equal("1,", Inhalt("clbDiagnosen").Wert)
+            ' Eine ID, die in einer anderen steckt (3 in 13), zählt auf beiden Wegen für sich.
+            Dim Dreizehn As New ModelsBenutzer.Diagnose With {.DiagnoseId = 13, .DiagnoseBezeichnung = "Tremor", .DiagnoseDiagnosedateiname = "Tremor.docx"}
+            Using db As New ModelsBenutzer.ZalleVanBenutzerContext
+                db.Diagnoses.Add(Dreizehn)
+                db.SaveChanges()
+            End Using
+            Try
+                Using db As New Models.ZalleVanProgrammContext
+                    db.Aktuellerdialoginhalts.Single(Function(a) a.FormularfeldName = "clbDiagnosen").FormularfeldwertWert = "13,1,"
+                    db.SaveChanges()
+                End Using
+                Liste.SetItemChecked(2, True)
+                Call New cTools().AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(Liste)
+                Assert.Equal("13,1,3,", Inhalt("clbDiagnosen").Wert)
+                Liste.SetItemChecked(2, False)
+                Call New cTools().AktualisiereAktuellerDialogInhaltUndAktuelleTextmarke(Liste)
+                Assert.Equal("13,1,", Inhalt("clbDiagnosen").Wert)
+                Klicke(Formular, "clbDiagnosen", "Epilepsie (Anfall)")
+                ' Ein Klick unter die Einträge ändert kein Häkchen und fügt nichts doppelt an.
+                Ausloesen(Liste, "MouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, 200, 0))
+                Assert.Equal("13,1,3,", Inhalt("clbDiagnosen").Wert)
+                Klicke(Formular, "clbDiagnosen", "Epilepsie (Anfall)")
+                Assert.Equal("13,1,", Inhalt("clbDiagnosen").Wert)
+            Finally
+                Using db As New ModelsBenutzer.ZalleVanBenutzerContext
+                    db.Diagnoses.Remove(Dreizehn)
+                    db.SaveChanges()
+                End Using
+            End Try
             Assert.Empty(Meldung.Texte)
         End Using
     End Sub
