@@ -366,6 +366,8 @@ Public Class cUpdater
             While Not downloadKomplett
                 Application.DoEvents()
             End While
+            ' Ein Fehler beim Herunterladen geht an die Fehlerbehandlung unten.
+            If downloadFehler IsNot Nothing Then Throw downloadFehler
             MeinLog.Loggen("Herunterladen des Programm-Updates abgeschlossen.", Nothing, "Info", "F", "Laden und Konfigurieren")
             ' Jetzt Pfad auf lokalem Laufwerk über Setup-Prozeass ausführen.
             MeinLog.Loggen("Entpacken des Programm-Updates wird gestartet.", Nothing, "Info", "F", "Laden und Konfigurieren")
@@ -374,6 +376,8 @@ Public Class cUpdater
                 MsgBox($"Beim Entpacken des Updates kam es zu einem Fehler. Fehlermeldung: {MeinFehler.Fehlermeldung}{vbCrLf}{vbCrLf}Programm wird beendet.",
                        MsgBoxStyle.Exclamation,
                        "Fehler beim Entpacken des Updates")
+                poFehler = MeinFehler
+                Exit Sub
             End If
             MeinLog.Loggen("Entpacken des Programm-Updates abgeschlossen.", Nothing, "Info", "F", "Laden und Konfigurieren")
 
@@ -426,6 +430,7 @@ Public Class cUpdater
     End Sub
 
     Private downloadKomplett As Boolean
+    Private downloadFehler As Exception
     Private Sub OnDownloadProgressChanged(sender As Object, e As DownloadProgressChangedEventArgs)
 
         ' Event, das den Fortschritt des Downloads aktualisiert.
@@ -494,6 +499,7 @@ Public Class cUpdater
             End Using
         Catch ex As Exception
             MessageBox.Show($"Ein Fehler ist aufgetreten: {ex.Message}")
+            downloadFehler = ex
             downloadKomplett = True
         End Try
 

@@ -203,6 +203,17 @@ Public Class UpdateTests
             Assert.Contains("Das Programm-Update auf Version 1.0.1.0 schlug fehl.", Meldung.Texte(3))
         End Using
         Assert.True(Ergebnis)
+
+        ' Ein Fehler beim Herunterladen (404) oder ein kaputtes Zip bricht das Update ab, bevor es als durchgeführt gemeldet wird.
+        LegeAufServer("kaputt.zip", Text.Encoding.UTF8.GetBytes("kein Zip"))
+        For Each Datei In {"fehlt.zip", "kaputt.zip"}
+            Dim UpdateFehler As New cFehler
+            Using Meldung As New Meldungen
+                Call New cUpdater().FuehreProgrammUpdateAus(New cVersion With {.ProgrammDownloadPfad = Wert("PHPSkriptAdresse") & Datei}, UpdateFehler)
+                Assert.DoesNotContain(Meldung.Texte, Function(t) t.Contains("wird nun durchgeführt"))
+            End Using
+            Assert.NotEqual(0, UpdateFehler.Fehlercode)
+        Next
     End Sub
 
     ' Dokumente-Update ----------------------------------------------------------------------------------------------------
