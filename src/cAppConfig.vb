@@ -167,7 +167,7 @@ Public Class cAppConfig
      ''' <summary>
      ''' Unlike SetzeSchluesselWert, this adds the key when it does not exist yet.
      ''' </summary>
-     Sub SetzeSchluesselWert_alt(ByVal piSchluesselName As String, ByVal piSchluesselWert As String, ByRef poFehler As cFehler, Optional piSektion As String = "AppSettings")
+     Sub SetzeSchluesselWert_alt(ByVal piSchluesselName As String, ByVal piSchluesselWert As String, ByRef poFehler As cFehler, Optional piSektion As String = "appSettings")
         Dim bSchluesselNichtGesetzt As Boolean = False
 
         Try

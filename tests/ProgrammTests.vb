@@ -169,6 +169,9 @@ Public Class ProgrammTests
         Assert.Equal(-1, Fehler.Fehlercode)
         Call New cAppConfig().LiesSchluesselWert("GibtEsNicht", Wert, New cFehler)
         Assert.Null(Wert)
+        ' Ohne Sektion schreibt SetzeSchluesselWert_alt in appSettings.
+        Call New cAppConfig().SetzeSchluesselWert_alt("DokumentenVersion", "1", Fehler)
+        Assert.Equal(0, Fehler.Fehlercode)
     End Sub
 
     <Fact>
