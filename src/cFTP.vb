@@ -78,8 +78,8 @@ Public Class cFTP
         End Try
 
         ' This runs after both the success and the error path, so each read ends its own
-        ' connection.
-        client.Disconnect()
+        ' connection. Without settings there is no client and nothing to end.
+        client?.Disconnect()
         Return lines
 
     End Function
@@ -92,6 +92,8 @@ Public Class cFTP
         Dim lines As String()
 
         lines = LiesTextDatei(PiDateiname)
+        ' Without the old content the write-back would replace the file with the error marker.
+        If lines.Length = 1 AndAlso lines(0) = "FEHLER" Then Return False
         ' For example, 3 lines give UBound 2. ReDim Preserve grows the array to 4 elements, and
         ' the new line goes to index 3.
         ReDim Preserve lines(UBound(lines) + 1)
