@@ -969,8 +969,8 @@ Public Class cDiagnose
                 Exit Sub
             End If
             strFormularfeldwert = Aktueller_Dialoginhalt(0).FormularfeldwertWert
-            ' Removes the whole entry "ID," from the comma-terminated list; e.g. ID 12 turns "3,12," into "3,",
-            ' and ID 2 leaves "12," alone.
+            ' Removes the whole entry "ID," from the comma-terminated list; e.g. ID 12 turns "3,12,"
+            ' into "3,", and ID 2 leaves "12," alone.
             strFormularfeldwert = Mid(Replace("," & strFormularfeldwert, "," & PiDiagnose.DiagnoseId & ",", ","), 2)
             Aktueller_Dialoginhalt(0).FormularfeldwertWert = strFormularfeldwert
             MeinValdaRexProgrammContext.SaveChanges()
@@ -996,10 +996,12 @@ Public Class cDiagnose
                 Exit Sub
             End If
             strFormularfeldwert = Aktueller_Dialoginhalt(0).FormularfeldwertWert
-            ' Appends the ID only if it is not yet a whole entry of the list, like SetzeDiagnosen, so a
-            ' MouseUp on an item that is already checked stores it once. A Nothing value is
+            ' Appends the ID only if it is not yet a whole entry of the list, like SetzeDiagnosen,
+            ' so a MouseUp on an item that is already checked stores it once. A Nothing value is
             ' concatenated as "", giving e.g. "12,".
-            If InStr("," & strFormularfeldwert, "," & PiDiagnose.DiagnoseId & ",") = 0 Then strFormularfeldwert = strFormularfeldwert & PiDiagnose.DiagnoseId & ","
+            If InStr("," & strFormularfeldwert, "," & PiDiagnose.DiagnoseId & ",") = 0 Then
+                strFormularfeldwert = strFormularfeldwert & PiDiagnose.DiagnoseId & ","
+            End If
 
             Aktueller_Dialoginhalt(0).FormularfeldwertWert = strFormularfeldwert
             MeinValdaRexProgrammContext.SaveChanges()
