@@ -10,7 +10,8 @@ mkdir -p "$ordner"
 mono "$hier/stubs/Server/bin/Debug/net48/ZalleVanServer.exe" 8088 "$ordner" > "$ordner/server.log" 2>&1 &
 server=$!
 trap 'kill $server 2>/dev/null' EXIT
-csharp -e 'var k = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey("Word.Application"); k.SetValue("", "Microsoft Word (Stand-in)"); k.CreateSubKey("CurVer").SetValue("", "Word.Application.16");'
+# Monos csharp stürzt selten beim Beenden ab (Timer-Thread); dann noch einmal.
+for versuch in 1 2 3; do csharp -e 'var k = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey("Word.Application"); k.SetValue("", "Microsoft Word (Stand-in)"); k.CreateSubKey("CurVer").SetValue("", "Word.Application.16");' && break; done
 export MONO_IOMAP=all LANG=de_DE.UTF-8 PATH="$hier/stubs/Oeffnen:$PATH"
 start=(mono "$hier/src/bin/Debug/net48/ZalleVan.exe" "$@")
 [ -n "${DISPLAY:-}" ] || start=(xvfb-run -a "${start[@]}")

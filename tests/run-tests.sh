@@ -9,7 +9,8 @@ export ZALLEVAN_SERVERORDNER=$(mktemp -d) ZALLEVAN_SERVERPORT=$(python3 -c "impo
 mono ../stubs/Server/bin/Debug/net48/ZalleVanServer.exe "$ZALLEVAN_SERVERPORT" "$ZALLEVAN_SERVERORDNER" > "$ZALLEVAN_SERVERORDNER.log" 2>&1 &
 trap 'kill $! 2>/dev/null' EXIT
 # Word-Stand-in in Monos Registry eintragen wie start.sh: cTools.IstWordInstalliert beendet den Start sonst mit End.
-csharp -e 'var k = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey("Word.Application"); k.SetValue("", "Microsoft Word (Stand-in)"); k.CreateSubKey("CurVer").SetValue("", "Word.Application.16");'
+# Monos csharp stürzt selten beim Beenden ab (Timer-Thread); dann noch einmal.
+for versuch in 1 2 3; do csharp -e 'var k = Microsoft.Win32.Registry.ClassesRoot.CreateSubKey("Word.Application"); k.SetValue("", "Microsoft Word (Stand-in)"); k.CreateSubKey("CurVer").SetValue("", "Word.Application.16");' && break; done
 export MONO_IOMAP=all LANG=de_DE.UTF-8
 # Der Runner liegt neben den Tests, damit Application.StartupPath wie beim Programm dessen Ordner ist.
 cp -r "${NUGET_PACKAGES:-$HOME/.nuget/packages}/xunit.runner.console/2.9.3/tools/net48/." bin/Debug/net48/
